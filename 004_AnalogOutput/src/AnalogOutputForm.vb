@@ -1,0 +1,133 @@
+Public Class AnalogOutputForm
+    Private ret As Integer              'ファンクションリターンコード取得用
+    Private iBdNo As Integer            'ボードIDを取得
+    Private iData(4) As Integer
+    Private sData(4) As Single
+    Private szPpcPrg As String
+    '定数定義
+    Private Const DTLEN As Integer = 4      'データエリア長
+    Private Sub AO_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' The text is converted implicitly, so non-numeric board text raises InvalidCastException.
+        iBdNo = txtBdNo.Text
+        szPpcPrg = func_GetAbovePath4(Application.StartupPath) & "\PPC\Bin\PPC.elf"
+    End Sub
+
+    Private Sub cmdOpenDevice_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOpenDevice.Click
+        ret = AP74X_OpenDevice
+        If ret <> 0 Then
+            lblStatus.Text = "AP74X_OpenDevice Return Code is " & CStr(ret)
+            Exit Sub
+        End If
+        ret = AP74X_SelBd(iBdNo)
+        If ret <> 0 Then
+            lblStatus.Text = "AP74X_SelBd Return Code is " & CStr(ret)
+            Exit Sub
+        End If
+        ret = SAP74X_ResetBd()
+        If ret <> 0 Then
+            lblStatus.Text = "SAP74X_ResetBd Return Code is " & CStr(ret)
+            Exit Sub
+        End If
+
+        ' The buttons change only after all three calls return 0.
+        cmdOpenDevice.Enabled = False
+        cmdLoadRun.Enabled = True
+        cmdCloseDevice.Enabled = True
+        lblStatus.Text = "Device Open COMPLETE"
+    End Sub
+
+    Private Sub cmdLoadRun_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdLoadRun.Click
+        ret = SAP74X_Load(szPpcPrg)
+        If ret <> 0 Then
+            lblStatus.Text = "AP74X_Load Return Code is " & CStr(ret)
+            Exit Sub
+        End If
+        ret = SAP74X_Run()
+        If ret <> 0 Then
+            lblStatus.Text = "AP74X_Run Return Code is " & CStr(ret)
+            Exit Sub
+        End If
+
+        cmdAo.Enabled = True
+
+        Dim MyData As Integer = 0
+        SAP74X_GetMem(&H91000008, Status)
+        If (MyData = 5) And (Status <> 11) Then
+            lblStatus.Text = "ACRO741-01 Initialyze Error!!!"
+            Exit Sub
+        End If
+
+        func_StrbAck()
+        lblStatus.Text = "Load && Run COMPLETE"
+    End Sub
+
+    Private Sub cmdAo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAo.Click
+        Dim I As Integer
+        Dim TextBoxName() As TextBox = {txtAO0, txtAO1, txtAO2, txtAO3}
+
+        For I = 0 To 3
+            ' Val reads the leading number and gives 0 for text without one, e.g. "1.5V" gives 1.5
+            ' and "abc" gives 0.
+            sData(I) = Val(TextBoxName(I).Text)
+        Next
+        ' Sends all four channel values as one block of DTLEN singles starting at sData(0);
+        ' sData(4) is never sent.
+        SAP74X_PutArray(&H91000040, DTLEN, sData(0), 1)
+
+        '出力データ設定
+        SAP74X_PutMem(&H91000000, 0, 1)                   'シーケンス番号設定
+        ' Mode 6 is written before mode 10 to the same address; keep this order.
+        SAP74X_PutMem(&H9100000C, 6.0F, 1)                '処理モード設定
+        SAP74X_PutMem(&H9100000C, 10.0F, 1)               '処理モード設定
+
+        ' Polls the status word until it reads 4, 5 or 15; any other value keeps looping, and
+        ' DoEvents keeps the form responsive meanwhile.
+        Do
+            Application.DoEvents()
+            SAP74X_GetMem(&H91000008, Status)
+            Select Case Status
+                Case 4
+                    lblStatus.Text = "Data Normalize ERROR!"
+                    func_StrbAck()
+                    Exit Sub
+                Case 5
+                    lblStatus.Text = "Data Output ERROR!"
+                    func_StrbAck()
+                    Exit Sub
+                Case 15
+                    lblStatus.Text = "Data Output COMPLETE!"
+                    Exit Do
+            End Select
+        Loop
+
+        ' A True result keeps the COMPLETE message; False replaces it.
+        If func_StrbAck() Then
+            Exit Sub
+        End If
+        lblStatus.Text = "Handling Error"
+
+    End Sub
+
+    Private Sub cmdCloseDevice_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCloseDevice.Click
+        SAP74X_PutMem(&H9100000C, 99.0F, 1)
+        AP74X_CloseDevice()
+        cmdCloseDevice.Enabled = False
+        cmdOpenDevice.Enabled = True
+        cmdLoadRun.Enabled = False
+        cmdAo.Enabled = False
+    End Sub
+
+
+    ''' <summary>
+    ''' End stops the process at once, so FormClosing handlers do not run.
+    ''' </summary>
+    Private Sub cmdExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExit.Click
+        AP74X_CloseDevice()
+        End
+    End Sub
+
+    Private Sub txtBdNo_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtBdNo.LostFocus
+        iBdNo = txtBdNo.Text
+    End Sub
+
+End Class
