@@ -51,8 +51,8 @@ Public Class AnalogOutputForm
         cmdAo.Enabled = True
 
         Dim MyData As Integer = 0
-        SAP74X_GetMem(&H91000008, Status)
-        If (MyData = 5) And (Status <> 11) Then
+        SAP74X_GetMem(&H91000008, iSts)
+        If (MyData = 5) And (iSts <> 11) Then
             lblStatus.Text = "ACRO741-01 Initialyze Error!!!"
             Exit Sub
         End If
@@ -84,8 +84,8 @@ Public Class AnalogOutputForm
         ' DoEvents keeps the form responsive meanwhile.
         Do
             Application.DoEvents()
-            SAP74X_GetMem(&H91000008, Status)
-            Select Case Status
+            SAP74X_GetMem(&H91000008, iSts)
+            Select Case iSts
                 Case 4
                     lblStatus.Text = "Data Normalize ERROR!"
                     func_StrbAck()
