@@ -46,7 +46,7 @@ Partial Class AiTmr
         '
         Me.lblAinData5.Location = New System.Drawing.Point(16, 188)
         Me.lblAinData5.Name = "lblAinData5"
-        Me.lblAinData5.Size = New System.Drawing.Size(213, 17)
+        Me.lblAinData5.Size = New System.Drawing.Size(213, 24)
         Me.lblAinData5.TabIndex = 27
         Me.lblAinData5.Text = "Channel 5 = 0000h"
         '
@@ -54,7 +54,7 @@ Partial Class AiTmr
         '
         Me.lblAinData4.Location = New System.Drawing.Point(16, 164)
         Me.lblAinData4.Name = "lblAinData4"
-        Me.lblAinData4.Size = New System.Drawing.Size(213, 17)
+        Me.lblAinData4.Size = New System.Drawing.Size(213, 24)
         Me.lblAinData4.TabIndex = 26
         Me.lblAinData4.Text = "Channel 4 = 0000h"
         '
@@ -62,7 +62,7 @@ Partial Class AiTmr
         '
         Me.lblAinData3.Location = New System.Drawing.Point(16, 140)
         Me.lblAinData3.Name = "lblAinData3"
-        Me.lblAinData3.Size = New System.Drawing.Size(213, 17)
+        Me.lblAinData3.Size = New System.Drawing.Size(213, 24)
         Me.lblAinData3.TabIndex = 25
         Me.lblAinData3.Text = "Channel 3 = 0000h"
         '
@@ -70,7 +70,7 @@ Partial Class AiTmr
         '
         Me.lblAinData2.Location = New System.Drawing.Point(16, 116)
         Me.lblAinData2.Name = "lblAinData2"
-        Me.lblAinData2.Size = New System.Drawing.Size(213, 17)
+        Me.lblAinData2.Size = New System.Drawing.Size(213, 24)
         Me.lblAinData2.TabIndex = 24
         Me.lblAinData2.Text = "Channel 2 = 0000h"
         '
@@ -78,7 +78,7 @@ Partial Class AiTmr
         '
         Me.lblAinData1.Location = New System.Drawing.Point(16, 92)
         Me.lblAinData1.Name = "lblAinData1"
-        Me.lblAinData1.Size = New System.Drawing.Size(213, 17)
+        Me.lblAinData1.Size = New System.Drawing.Size(213, 24)
         Me.lblAinData1.TabIndex = 23
         Me.lblAinData1.Text = "Channel 1 = 0000h"
         '
@@ -86,7 +86,7 @@ Partial Class AiTmr
         '
         Me.lblAinData0.Location = New System.Drawing.Point(16, 68)
         Me.lblAinData0.Name = "lblAinData0"
-        Me.lblAinData0.Size = New System.Drawing.Size(213, 17)
+        Me.lblAinData0.Size = New System.Drawing.Size(213, 24)
         Me.lblAinData0.TabIndex = 22
         Me.lblAinData0.Text = "Channel 0 = 0000h"
         '

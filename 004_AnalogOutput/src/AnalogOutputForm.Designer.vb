@@ -80,7 +80,7 @@ Partial Class AnalogOutputForm
         '
         Me.lblAIO3.Location = New System.Drawing.Point(16, 158)
         Me.lblAIO3.Name = "lblAIO3"
-        Me.lblAIO3.Size = New System.Drawing.Size(220, 17)
+        Me.lblAIO3.Size = New System.Drawing.Size(220, 24)
         Me.lblAIO3.TabIndex = 41
         Me.lblAIO3.Text = "Channel 3 =         V"
         '
@@ -88,7 +88,7 @@ Partial Class AnalogOutputForm
         '
         Me.lblAIO2.Location = New System.Drawing.Point(16, 128)
         Me.lblAIO2.Name = "lblAIO2"
-        Me.lblAIO2.Size = New System.Drawing.Size(220, 17)
+        Me.lblAIO2.Size = New System.Drawing.Size(220, 24)
         Me.lblAIO2.TabIndex = 40
         Me.lblAIO2.Text = "Channel 2 =         V"
         '
@@ -96,7 +96,7 @@ Partial Class AnalogOutputForm
         '
         Me.lblAIO1.Location = New System.Drawing.Point(16, 98)
         Me.lblAIO1.Name = "lblAIO1"
-        Me.lblAIO1.Size = New System.Drawing.Size(220, 17)
+        Me.lblAIO1.Size = New System.Drawing.Size(220, 24)
         Me.lblAIO1.TabIndex = 39
         Me.lblAIO1.Text = "Channel 1 =         V"
         '
@@ -104,7 +104,7 @@ Partial Class AnalogOutputForm
         '
         Me.lblAIO0.Location = New System.Drawing.Point(16, 68)
         Me.lblAIO0.Name = "lblAIO0"
-        Me.lblAIO0.Size = New System.Drawing.Size(220, 17)
+        Me.lblAIO0.Size = New System.Drawing.Size(220, 24)
         Me.lblAIO0.TabIndex = 38
         Me.lblAIO0.Text = "Channel 0 =         V"
         '

@@ -162,7 +162,7 @@ Public Class AnalogInputForm
         ' Only the six channels with labels are shown.
         For iCnt = 0 To 5
             szAinData(iCnt) = Hex(iData(iCnt))
-            lblAinData(iCnt).Text = "Channel " & iCnt & " = " & String.Format(szAinData(iCnt), "#0000") & "h"
+            lblAinData(iCnt).Text = "Channel " & iCnt & " = " & szAinData(iCnt).PadLeft(4, "0"c) & "h"
         Next iCnt
 
     End Sub

@@ -42,7 +42,7 @@ Partial Class AiExtClk
         '
         Me.lblAinData5.Location = New System.Drawing.Point(16, 188)
         Me.lblAinData5.Name = "lblAinData5"
-        Me.lblAinData5.Size = New System.Drawing.Size(213, 17)
+        Me.lblAinData5.Size = New System.Drawing.Size(213, 24)
         Me.lblAinData5.TabIndex = 58
         Me.lblAinData5.Text = "Channel 5 = 0000h"
         '
@@ -50,7 +50,7 @@ Partial Class AiExtClk
         '
         Me.lblAinData4.Location = New System.Drawing.Point(16, 164)
         Me.lblAinData4.Name = "lblAinData4"
-        Me.lblAinData4.Size = New System.Drawing.Size(213, 17)
+        Me.lblAinData4.Size = New System.Drawing.Size(213, 24)
         Me.lblAinData4.TabIndex = 57
         Me.lblAinData4.Text = "Channel 4 = 0000h"
         '
@@ -58,7 +58,7 @@ Partial Class AiExtClk
         '
         Me.lblAinData3.Location = New System.Drawing.Point(16, 140)
         Me.lblAinData3.Name = "lblAinData3"
-        Me.lblAinData3.Size = New System.Drawing.Size(213, 17)
+        Me.lblAinData3.Size = New System.Drawing.Size(213, 24)
         Me.lblAinData3.TabIndex = 56
         Me.lblAinData3.Text = "Channel 3 = 0000h"
         '
@@ -66,7 +66,7 @@ Partial Class AiExtClk
         '
         Me.lblAinData2.Location = New System.Drawing.Point(16, 116)
         Me.lblAinData2.Name = "lblAinData2"
-        Me.lblAinData2.Size = New System.Drawing.Size(213, 17)
+        Me.lblAinData2.Size = New System.Drawing.Size(213, 24)
         Me.lblAinData2.TabIndex = 55
         Me.lblAinData2.Text = "Channel 2 = 0000h"
         '
@@ -74,7 +74,7 @@ Partial Class AiExtClk
         '
         Me.lblAinData1.Location = New System.Drawing.Point(16, 92)
         Me.lblAinData1.Name = "lblAinData1"
-        Me.lblAinData1.Size = New System.Drawing.Size(213, 17)
+        Me.lblAinData1.Size = New System.Drawing.Size(213, 24)
         Me.lblAinData1.TabIndex = 54
         Me.lblAinData1.Text = "Channel 1 = 0000h"
         '
@@ -82,7 +82,7 @@ Partial Class AiExtClk
         '
         Me.lblAinData0.Location = New System.Drawing.Point(16, 68)
         Me.lblAinData0.Name = "lblAinData0"
-        Me.lblAinData0.Size = New System.Drawing.Size(213, 17)
+        Me.lblAinData0.Size = New System.Drawing.Size(213, 24)
         Me.lblAinData0.TabIndex = 53
         Me.lblAinData0.Text = "Channel 0 = 0000h"
         '
