@@ -5,7 +5,7 @@
  * strobe/acknowledge, its status word and the commands the forms write to REQ.
  * The analog inputs come from the environment variable AP74X_AIN (up to six voltages, separated by
  * spaces or commas); what the analog outputs put out is printed on standard output.
- * Build: gcc -shared -fPIC -o stubs/libAP74xDLL.so stubs/AP74xDLL.c
+ * Build: gcc -shared -fPIC -o stubs/libAP74xDLL.so stubs/AP74xDLL.c -lm
  */
 #include <math.h>
 #include <stdint.h>
