@@ -1,0 +1,75 @@
+Public Class ErrorTests
+    Inherits BoardTest
+
+    <Theory>
+    <InlineData("AiTmr", "txtBdNo")> <InlineData("AoTmr", "txtBdNo")> <InlineData("AiEndInt", "txtBdNo")>
+    <InlineData("AnalogOutput", "txtBdNo")> <InlineData("AnalogInput", "BoardNoTextBox")> <InlineData("AiExtClk", "txtBdNo")>
+    Public Sub BoardNumberWithoutABoardStopsOpenDevice(program As String, box As String)
+        Make(program)
+        Type(box, "3")
+        Click("cmdOpenDevice")
+        Assert.Equal("AP74X_SelBd Return Code is -11", Status())
+        Assert.True(Enabled("cmdOpenDevice"))
+        Assert.False(Enabled("cmdLoadRun"))
+        Assert.False(Enabled("cmdCloseDevice"))
+    End Sub
+
+    <Theory>
+    <InlineData("AiTmr")> <InlineData("AoTmr")> <InlineData("AiEndInt")>
+    <InlineData("AnalogOutput")> <InlineData("AnalogInput")> <InlineData("AiExtClk")>
+    Public Sub MissingFirmwareStopsLoadRun(program As String)
+        Start(program, load:=False)
+        Dim folder = Environment.CurrentDirectory
+        Environment.CurrentDirectory = IO.Path.GetTempPath()
+        Try
+            Click("cmdLoadRun")
+        Finally
+            Environment.CurrentDirectory = folder
+        End Try
+        Assert.Equal("AP74X_Load Return Code is -3", Status())
+        Assert.False(CommandButton().Enabled)
+    End Sub
+
+    <Theory>
+    <InlineData("AiTmr")> <InlineData("AiEndInt")> <InlineData("AnalogInput")> <InlineData("AiExtClk")>
+    Public Sub InputBeyondTenVoltsIsANormalizeError(program As String)
+        Start(program)
+        Environment.SetEnvironmentVariable("AP74X_AIN", "0 10.5")
+        CommandButton().PerformClick()
+        Assert.Equal("Data Normalize ERROR!", Status())
+    End Sub
+
+    <Theory>
+    <InlineData("AnalogOutput", "txtAO2")> <InlineData("AoTmr", "txtAmp")>
+    Public Sub OutputBeyondTenVoltsIsANormalizeError(program As String, box As String)
+        Start(program)
+        Type(box, "10.5")
+        CommandButton().PerformClick()
+        Assert.Equal("Data Normalize ERROR!", Status())
+    End Sub
+
+    <Theory>
+    <InlineData("AiTmr", "Data Get ERROR!")> <InlineData("AoTmr", "Data Output ERROR!")>
+    Public Sub PeriodZeroIsAnError(program As String, message As String)
+        Start(program)
+        Environment.SetEnvironmentVariable("AP74X_AIN", "1")
+        Type("txtPeriod", "0")
+        CommandButton().PerformClick()
+        Assert.Equal(message, Status())
+    End Sub
+
+    <Fact>
+    Public Sub AoTmrRoundsTheAmplitudeToOneDecimal()
+        Make("AoTmr")
+        Type("txtAmp", "5.04")
+        Assert.Equal("5.0", f.Controls("txtAmp").Text)
+    End Sub
+
+    <Fact>
+    Public Sub GetAbovePath4GoesFourLevelsUpAtBackslashes()
+        Assert.Equal("C:\v", Global.AiEndInt.mdlSubFunc.func_GetAbovePath4("C:\v\w\x\y\z.exe"))
+        Assert.Equal("", Global.AiEndInt.mdlSubFunc.func_GetAbovePath4("/work/bin"))
+        Assert.Equal("C:\v", Global.AiExtClk.mdlSubFunc.func_GetAbovePath4("C:\v\w\x\y\z.exe"))
+        Assert.Equal("", Global.AiExtClk.mdlSubFunc.func_GetAbovePath4("/work/bin"))
+    End Sub
+End Class
