@@ -5,6 +5,8 @@
 Public MustInherit Class BoardTest
     Implements IDisposable
 
+    Public Shared ReadOnly Programs As New TheoryData(Of String) From {"AiTmr", "AoTmr", "AiEndInt", "AnalogOutput", "AnalogInput", "AiExtClk"}
+
     Protected f As Form
 
     Protected Function Make(program As String) As Form

@@ -15,8 +15,7 @@ Public Class ErrorTests
     End Sub
 
     <Theory>
-    <InlineData("AiTmr")> <InlineData("AoTmr")> <InlineData("AiEndInt")>
-    <InlineData("AnalogOutput")> <InlineData("AnalogInput")> <InlineData("AiExtClk")>
+    <MemberData(NameOf(Programs))>
     Public Sub MissingFirmwareStopsLoadRun(program As String)
         Start(program, load:=False)
         Dim folder = Environment.CurrentDirectory

@@ -2,8 +2,7 @@ Public Class JobTests
     Inherits BoardTest
 
     <Theory>
-    <InlineData("AiTmr")> <InlineData("AoTmr")> <InlineData("AiEndInt")>
-    <InlineData("AnalogOutput")> <InlineData("AnalogInput")> <InlineData("AiExtClk")>
+    <MemberData(NameOf(Programs))>
     Public Sub OpenDeviceEnablesLoadRunAndClose(program As String)
         Start(program, load:=False)
         Assert.Equal("Device Open COMPLETE", Status())
@@ -13,8 +12,7 @@ Public Class JobTests
     End Sub
 
     <Theory>
-    <InlineData("AiTmr")> <InlineData("AoTmr")> <InlineData("AiEndInt")>
-    <InlineData("AnalogOutput")> <InlineData("AnalogInput")> <InlineData("AiExtClk")>
+    <MemberData(NameOf(Programs))>
     Public Sub LoadRunEnablesTheCommand(program As String)
         Make(program)
         Click("cmdOpenDevice")
@@ -25,8 +23,7 @@ Public Class JobTests
     End Sub
 
     <Theory>
-    <InlineData("AiTmr")> <InlineData("AoTmr")> <InlineData("AiEndInt")>
-    <InlineData("AnalogOutput")> <InlineData("AnalogInput")> <InlineData("AiExtClk")>
+    <MemberData(NameOf(Programs))>
     Public Sub CloseDeviceRestoresTheButtonsAndOpenWorksAgain(program As String)
         Start(program)
         Click("cmdCloseDevice")
