@@ -168,6 +168,7 @@ int _AP74X_Run(void)
 {
     if (!loaded) return RTNG5;
     running = 1;
+    command = 0;
     set_int(STS, 11);
     set_int(ACK, 0);
     return RTOK;

@@ -9,7 +9,7 @@ Public MustInherit Class BoardTest
 
     Protected f As Form
 
-    Protected Function Make(program As String) As Form
+    Protected Sub Make(program As String)
         Select Case program
             Case "AiTmr" : f = New Global.AiTmr.AiTmr()
             Case "AoTmr" : f = New Global.AoTmr.AoTmr()
@@ -19,8 +19,7 @@ Public MustInherit Class BoardTest
             Case "AiExtClk" : f = New Global.AiExtClk.AiExtClk()
         End Select
         f.Show()
-        Return f
-    End Function
+    End Sub
 
     ''' <summary>A new form with OpenDevice, and Load &amp; Run unless load is False, clicked.</summary>
     Protected Sub Start(program As String, Optional load As Boolean = True)
