@@ -41,7 +41,7 @@
 #define CMD_EXIT 99
 
 static unsigned char window[WINDOW_SIZE];
-static int loaded, running, command;
+static int loaded, elf, running, command;
 
 static int32_t get_int(unsigned off) { int32_t v; memcpy(&v, window + off, 4); return v; }
 static float get_float(unsigned off) { float v; memcpy(&v, window + off, 4); return v; }
@@ -148,10 +148,11 @@ int _AP74X_ResetBd(void)
     return RTOK;
 }
 
-/* The firmware's name, with backslashes read as slashes and a leading one as the current folder. */
+/* The firmware's name, with backslashes read as slashes and a leading one as the current folder.
+ * Any file loads; only one that starts with the ELF magic is a firmware that Run can start. */
 int _AP74X_Load(const char *name)
 {
-    char path[4096];
+    char path[4096], magic[4];
     FILE *f;
     size_t i;
     snprintf(path, sizeof path, "%s%s", name[0] == '\\' ? "." : "", name);
@@ -160,13 +161,16 @@ int _AP74X_Load(const char *name)
     f = fopen(path, "rb");
     loaded = f != NULL;
     if (!f) return RTNG3;
+    elf = fread(magic, 1, 4, f) == 4 && memcmp(magic, "\177ELF", 4) == 0;
     fclose(f);
     return RTOK;
 }
 
+/* A file that is no firmware leaves the board as reset: it never reports 11 (initialised). */
 int _AP74X_Run(void)
 {
     if (!loaded) return RTNG5;
+    if (!elf) return RTOK;
     running = 1;
     command = 0;
     set_int(STS, 11);

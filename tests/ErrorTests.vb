@@ -14,19 +14,40 @@ Public Class ErrorTests
         Assert.False(Enabled("cmdCloseDevice"))
     End Sub
 
+    ''' <summary>Clicks Load &amp; Run with folder as the current one, where the forms look for the firmware.</summary>
+    Private Sub LoadRunIn(folder As String)
+        Dim current = Environment.CurrentDirectory
+        Environment.CurrentDirectory = folder
+        Try
+            Click("cmdLoadRun")
+        Finally
+            Environment.CurrentDirectory = current
+        End Try
+    End Sub
+
     <Theory>
     <MemberData(NameOf(Programs))>
     Public Sub MissingFirmwareStopsLoadRun(program As String)
         Start(program, load:=False)
-        Dim folder = Environment.CurrentDirectory
-        Environment.CurrentDirectory = IO.Path.GetTempPath()
-        Try
-            Click("cmdLoadRun")
-        Finally
-            Environment.CurrentDirectory = folder
-        End Try
+        LoadRunIn(IO.Path.GetTempPath())
         Assert.Equal("AP74X_Load Return Code is -3", Status())
         Assert.False(CommandButton().Enabled)
+    End Sub
+
+    ''' <summary>A new form opened, with Load &amp; Run clicked on a file that is no firmware.</summary>
+    Private Sub StartWithoutFirmware(program As String)
+        Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), "NoFirmware")
+        IO.Directory.CreateDirectory(IO.Path.Combine(folder, "PPC", "Bin"))
+        IO.File.WriteAllText(IO.Path.Combine(folder, "PPC", "Bin", "PPC.elf"), "")
+        Start(program, load:=False)
+        LoadRunIn(folder)
+    End Sub
+
+    <Theory>
+    <MemberData(NameOf(Programs))>
+    Public Sub FirmwareThatNeverStartsIsAnInitializeError(program As String)
+        StartWithoutFirmware(program)
+        Assert.Equal("ACRO741-01 Initialyze Error!!!", Status())
     End Sub
 
     <Theory>

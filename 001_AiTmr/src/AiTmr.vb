@@ -74,14 +74,15 @@ Public Class AiTmr
         End If
         ' AiTmr is enabled once Run succeeds, before the status check below.
         cmdAiTmr.Enabled = True
-Reset:  '初期化が終わっているかを確認する
         Dim sts As Integer = 0
-
+Reset:  '初期化が終わっているかを確認する
+        sts += 1
         SAP74X_GetMem(&H91000008, iSts)
         If sts = 5 And iSts <> 11 Then
             lblStatus.Text = "ACRO741-01 Initialyze Error!!!"
             Exit Sub
         End If
+        If iSts <> 11 Then GoTo Reset
         ' complete process. So Acknowdge-Strobe to ack.
         func_StrbAck()
         lblStatus.Text = "Load && Run COMPLETE"

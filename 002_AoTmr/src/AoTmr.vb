@@ -82,11 +82,14 @@ Public Class AoTmr
 
         '  PPC Initialize COMPLETE 
         Dim cmd As Integer = 0
-        Call AP74XDLL.SAP74X_GetMem(&H91000008, mdlHndl.iSts)
-        If cmd = 5 And mdlHndl.iSts <> 11 Then
-            lblStatus.Text = "ACRO741-01 Initialyze Error!!!"
-            Exit Sub
-        End If
+        Do
+            cmd += 1
+            Call AP74XDLL.SAP74X_GetMem(&H91000008, mdlHndl.iSts)
+            If cmd = 5 And mdlHndl.iSts <> 11 Then
+                lblStatus.Text = "ACRO741-01 Initialyze Error!!!"
+                Exit Sub
+            End If
+        Loop While mdlHndl.iSts <> 11
 
         mdlHndl.func_StrbAck()
 

@@ -50,11 +50,14 @@ Public Class AiEndInt
             Else
                 cmdAiEndInt.Enabled = True
                 Dim count As Integer = 0
-                SAP74X_GetMem(&H91000008, iSts)
-                If (count = 5 And iSts <> 11) Then
-                    lblStatus.Text = "ACRO741-01 Initialyze Error!!!"
-                    Exit Sub
-                End If
+                Do
+                    count += 1
+                    SAP74X_GetMem(&H91000008, iSts)
+                    If (count = 5 And iSts <> 11) Then
+                        lblStatus.Text = "ACRO741-01 Initialyze Error!!!"
+                        Exit Sub
+                    End If
+                Loop While iSts <> 11
                 func_StrbAck()
                 lblStatus.Text = "Load & Run COMPLETE"
             End If

@@ -51,11 +51,14 @@ Public Class AnalogOutputForm
         cmdAo.Enabled = True
 
         Dim MyData As Integer = 0
-        SAP74X_GetMem(&H91000008, iSts)
-        If (MyData = 5) And (iSts <> 11) Then
-            lblStatus.Text = "ACRO741-01 Initialyze Error!!!"
-            Exit Sub
-        End If
+        Do
+            MyData += 1
+            SAP74X_GetMem(&H91000008, iSts)
+            If (MyData = 5) And (iSts <> 11) Then
+                lblStatus.Text = "ACRO741-01 Initialyze Error!!!"
+                Exit Sub
+            End If
+        Loop While iSts <> 11
 
         func_StrbAck()
         lblStatus.Text = "Load && Run COMPLETE"

@@ -92,11 +92,14 @@ Public Class AnalogInputForm
         ' Board Initialize
         iWaitTime = 0
 
-        SAP74X_GetMem(&H91000008, iSts)
-        If (iWaitTime = 5 And iSts <> 11) Then
-            lblStatus.Text() = "ACRO741-01 Initialyze Error!!!"
-            Exit Sub
-        End If
+        Do
+            iWaitTime += 1
+            SAP74X_GetMem(&H91000008, iSts)
+            If (iWaitTime = 5 And iSts <> 11) Then
+                lblStatus.Text() = "ACRO741-01 Initialyze Error!!!"
+                Exit Sub
+            End If
+        Loop While (iSts <> 11)
 
         func_StrbAck()
         lblStatus.Text() = "Load & Run COMPLETE"

@@ -72,11 +72,14 @@ Public Class AiExtClk
 
         Dim iStsAddr As Integer = &H91000008   '20/DEC/2010
         Dim nStatus As Integer = 0                'Initial value
-        SAP74X_GetMem(iStsAddr, iSts) '20/DEC/2010
-        If (nStatus = 5 And iSts <> 11) Then
-            lblStatus.Text = "ACRO741-01 Initialyze Error!!!"
-            Exit Sub
-        End If
+        Do
+            nStatus += 1
+            SAP74X_GetMem(iStsAddr, iSts) '20/DEC/2010
+            If (nStatus = 5 And iSts <> 11) Then
+                lblStatus.Text = "ACRO741-01 Initialyze Error!!!"
+                Exit Sub
+            End If
+        Loop While iSts <> 11
         Call func_StrbAck()   '20/DEC/2010
 
         lblStatus.Text = "Load & Run COMPLETE"
