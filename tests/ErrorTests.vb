@@ -14,6 +14,17 @@ Public Class ErrorTests
         Assert.False(Enabled("cmdCloseDevice"))
     End Sub
 
+    <Theory>
+    <InlineData("AiTmr", "txtBdNo")> <InlineData("AiTmr", "txtPeriod")> <InlineData("AoTmr", "txtBdNo")> <InlineData("AoTmr", "txtPeriod")>
+    <InlineData("AoTmr", "txtAmp")> <InlineData("AiEndInt", "txtBdNo")> <InlineData("AnalogOutput", "txtBdNo")>
+    <InlineData("AnalogInput", "BoardNoTextBox")> <InlineData("AiExtClk", "txtBdNo")>
+    Public Sub ClearedBoxGetsItsLastValueBack(program As String, box As String)
+        Make(program)
+        Dim last = f.Controls(box).Text
+        Type(box, "")
+        Assert.Equal(last, f.Controls(box).Text)
+    End Sub
+
     ''' <summary>Clicks Load &amp; Run with folder as the current one, where the forms look for the firmware.</summary>
     Private Sub LoadRunIn(folder As String)
         Dim current = Environment.CurrentDirectory

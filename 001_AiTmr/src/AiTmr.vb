@@ -176,6 +176,7 @@ Data:   SAP74X_GetArray(&H91000028, DTLEN, sData(0))
     ''' </summary>
     Private Sub txtBdNo_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtBdNo.LostFocus
         '実行中にもしボードNoを変えても追跡できるように
+        If Not IsNumeric(txtBdNo.Text) Then txtBdNo.Text = iBdNo
         iBdNo = CInt(txtBdNo.Text)
     End Sub
 
@@ -185,6 +186,7 @@ Data:   SAP74X_GetArray(&H91000028, DTLEN, sData(0))
     ''' </summary>
     Private Sub TextBox1_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtPeriod.LostFocus
         '実行中にもしアポテックボード操作周期を変えても追跡できるように
+        If Not IsNumeric(txtPeriod.Text) Then txtPeriod.Text = iPeriod
         iPeriod = CInt(txtPeriod.Text)
     End Sub
 

@@ -174,16 +174,19 @@ Public Class AoTmr
     End Sub
 
     Private Sub txtBdNo_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtBdNo.LostFocus
+        If Not IsNumeric(txtBdNo.Text) Then txtBdNo.Text = iBdNo
         iBdNo = CInt(txtBdNo.Text)
     End Sub
 
     Private Sub txtPeriod_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPeriod.LostFocus
+        If Not IsNumeric(txtPeriod.Text) Then txtPeriod.Text = iPeriod
         iPeriod = CInt(txtPeriod.Text)
     End Sub
 
     Private Sub txtAmp_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtAmp.LostFocus
         ' Rounds the shown text to one decimal, so "5.04" becomes "5.0" and sAmp gets 5.0.
-        ' Non-numeric text makes CSng throw.
+        ' Non-numeric text gets the last amplitude back.
+        If Not IsNumeric(txtAmp.Text) Then txtAmp.Text = sAmp
         txtAmp.Text = Format(CSng(txtAmp.Text), "#0.0")
         sAmp = CSng(txtAmp.Text)
     End Sub

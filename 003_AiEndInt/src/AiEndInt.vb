@@ -135,6 +135,7 @@ Public Class AiEndInt
     End Sub
 
     Private Sub txtBdNo_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtBdNo.LostFocus
+        If Not IsNumeric(txtBdNo.Text) Then txtBdNo.Text = iBdNo
         iBdNo = txtBdNo.Text
     End Sub
 

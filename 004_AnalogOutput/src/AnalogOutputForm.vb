@@ -130,6 +130,7 @@ Public Class AnalogOutputForm
     End Sub
 
     Private Sub txtBdNo_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtBdNo.LostFocus
+        If Not IsNumeric(txtBdNo.Text) Then txtBdNo.Text = iBdNo
         iBdNo = txtBdNo.Text
     End Sub
 

@@ -4,8 +4,8 @@ Public Class AnalogInputForm
     ' ----------------------------------------------
     Dim ret As Integer
     ''' <summary>
-    ''' Set from the text box by implicit conversion, so text that is not a number throws
-    ''' InvalidCastException. A fraction such as "1.5" is rounded.
+    ''' Set from the text box by implicit conversion; text that is not a number gets the last
+    ''' board number back in the box. A fraction such as "1.5" is rounded.
     ''' </summary>
     Dim iBdNo As Integer
 
@@ -202,6 +202,7 @@ Public Class AnalogInputForm
     ' ----------------------------------------------
     Private Sub txtBdNo_LostFocus(ByVal sender As Object, ByVal e As EventArgs) Handles BoardNoTextBox.LostFocus
         ' Get Board Number
+        If Not IsNumeric(BoardNoTextBox.Text()) Then BoardNoTextBox.Text() = iBdNo
         iBdNo = BoardNoTextBox.Text()
     End Sub
 

@@ -184,6 +184,7 @@ Public Class AiExtClk
 
     Private Sub txtBdNo_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtBdNo.LostFocus
         ' The new board number takes effect at the next OpenDevice click.
+        If Not IsNumeric(txtBdNo.Text) Then txtBdNo.Text = iBdNo
         iBdNo = txtBdNo.Text
     End Sub
 End Class
