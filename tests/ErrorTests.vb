@@ -61,6 +61,30 @@ Public Class ErrorTests
         Assert.Equal("ACRO741-01 Initialyze Error!!!", Status())
     End Sub
 
+    ''' <summary>Clicks AiTmr with a click on button queued behind it, so that it comes while AiTmr waits for the board.</summary>
+    Private Sub ClickAiTmrAnd(button As String)
+        f.BeginInvoke(Sub() Click(button))
+        Using watchdog As New Timer With {.Interval = 3000, .Enabled = True}
+            AddHandler watchdog.Tick, Sub() Throw New TimeoutException("AiTmr still waits for the board")
+            Click("cmdAiTmr")
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CloseDeviceEndsTheWaitForABoardThatNeverAnswers()
+        StartWithoutFirmware("AiTmr")
+        ClickAiTmrAnd("cmdCloseDevice")
+        Assert.True(Enabled("cmdOpenDevice"))
+    End Sub
+
+    <Fact>
+    Public Sub ASecondAiTmrClickWaitsForTheFirst()
+        Start("AiTmr")
+        ClickAiTmrAnd("cmdAiTmr")
+        Assert.Equal("Data Get COMPLETE!", Status())
+        Assert.True(Enabled("cmdAiTmr"))
+    End Sub
+
     <Theory>
     <InlineData("AiTmr")> <InlineData("AiEndInt")> <InlineData("AnalogInput")> <InlineData("AiExtClk")>
     Public Sub InputBeyondTenVoltsIsANormalizeError(program As String)

@@ -107,25 +107,30 @@ Reset:  '初期化が終わっているかを確認する
         SAP74X_PutMem(&H9100000C, 5.0F, 1)
         'メモリアドレス(MEM_AILEVEL)に書き込む。RANGEは10Vです。
         SAP74X_PutMem(&H9100000C, 10.0F, 1)
+        ' AiTmr stays disabled while this one polls.
+        cmdAiTmr.Enabled = False
         'フラグポーリング(Pauper)らしき事をする。メモリ値をiSts変数にコピー
 STS:    Application.DoEvents()
         ' DoEvents before each read keeps the form responsive while the status word at &H91000008
-        ' is polled.
+        ' is polled; CloseDevice clicked meanwhile ends the poll.
+        If Not cmdCloseDevice.Enabled Then Exit Sub
         SAP74X_GetMem(&H91000008, iSts)
-        ' Any status other than 2, 6 or 16 loops back to STS, so the loop ends only on one of
-        ' those three values.
+        ' Any other status than 2, 6 or 16 loops back to STS.
         Select Case iSts
             Case 2
                 lblStatus.Text = "Data Normalize ERROR!"
+                cmdAiTmr.Enabled = True
                 ' Error statuses are acknowledged too before leaving.
                 func_StrbAck()
                 Exit Sub
             Case 6
                 lblStatus.Text = "Data Get ERROR!"
+                cmdAiTmr.Enabled = True
                 func_StrbAck()
                 Exit Sub
             Case 16
                 lblStatus.Text = "Data Get COMPLETE!"
+                cmdAiTmr.Enabled = True
                 GoTo Data
             Case Else
                 '何もしない

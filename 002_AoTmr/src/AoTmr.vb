@@ -114,27 +114,34 @@ Public Class AoTmr
         Call AP74XDLL.SAP74X_PutMem(&H9100000C, CSng(10), 1)
 
         ' Polls the status word until it reads 4, 5, 7 or 15; any other value keeps looping.
-        ' DoEvents keeps the form responsive, so other buttons can be clicked while this runs.
+        ' DoEvents keeps the form responsive, so other buttons can be clicked while this runs:
+        ' AoTmr stays disabled meanwhile, and CloseDevice ends the poll.
+        cmdAoTmr.Enabled = False
         Do
             System.Windows.Forms.Application.DoEvents()
+            If Not cmdCloseDevice.Enabled Then Exit Sub
 
             Call AP74XDLL.SAP74X_GetMem(&H91000008, mdlHndl.iSts)
 
             Select Case mdlHndl.iSts
                 Case 4  '  Data Normalize Error
                     lblStatus.Text = "Data Normalize ERROR!"
+                    cmdAoTmr.Enabled = True
                     mdlHndl.func_StrbAck()
                     Exit Sub
                 Case 5  '  Data Output Error end
                     lblStatus.Text = "Data Output ERROR!"
+                    cmdAoTmr.Enabled = True
                     mdlHndl.func_StrbAck()
                     Exit Sub
                 Case 7  '  Data Output Error end
                     lblStatus.Text = "Data Output ERROR!"
+                    cmdAoTmr.Enabled = True
                     mdlHndl.func_StrbAck()
                     Exit Sub
                 Case 15  '  All Complete
                     lblStatus.Text = "Data Output COMPLETE!"
+                    cmdAoTmr.Enabled = True
                     Exit Do
             End Select
         Loop

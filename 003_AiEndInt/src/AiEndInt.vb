@@ -77,24 +77,30 @@ Public Class AiEndInt
         SAP74X_PutMem(&H9100000C, 10.0!, 1)
 
         ' Polls until the status at &H91000008 is &H2, &H9 or &H13; any other value keeps the loop
-        ' going. DoEvents keeps the form responsive meanwhile.
+        ' going. DoEvents keeps the form responsive meanwhile: AiEndInt stays disabled, and
+        ' CloseDevice ends the poll.
+        cmdAiEndInt.Enabled = False
         While (1)
             Application.DoEvents()
+            If Not cmdCloseDevice.Enabled Then Exit Sub
             SAP74X_GetMem(&H91000008, iSts)
             Select Case iSts
 
                 Case &H2 'R
                     lblStatus.Text = "Data Normalize ERROR!"
+                    cmdAiEndInt.Enabled = True
                     func_StrbAck()
                     Exit Sub
 
                 Case &H9 'R
                     lblStatus.Text = "Data Get ERROR!"
+                    cmdAiEndInt.Enabled = True
                     func_StrbAck()
                     Exit Sub
 
                 Case &H13 'R
                     lblStatus.Text = "Data Get COMPLETE!"
+                    cmdAiEndInt.Enabled = True
                     Exit While
             End Select
         End While

@@ -84,21 +84,27 @@ Public Class AnalogOutputForm
         SAP74X_PutMem(&H9100000C, 10.0F, 1)               '処理モード設定
 
         ' Polls the status word until it reads 4, 5 or 15; any other value keeps looping, and
-        ' DoEvents keeps the form responsive meanwhile.
+        ' DoEvents keeps the form responsive meanwhile: Ao stays disabled, and CloseDevice ends
+        ' the poll.
+        cmdAo.Enabled = False
         Do
             Application.DoEvents()
+            If Not cmdCloseDevice.Enabled Then Exit Sub
             SAP74X_GetMem(&H91000008, iSts)
             Select Case iSts
                 Case 4
                     lblStatus.Text = "Data Normalize ERROR!"
+                    cmdAo.Enabled = True
                     func_StrbAck()
                     Exit Sub
                 Case 5
                     lblStatus.Text = "Data Output ERROR!"
+                    cmdAo.Enabled = True
                     func_StrbAck()
                     Exit Sub
                 Case 15
                     lblStatus.Text = "Data Output COMPLETE!"
+                    cmdAo.Enabled = True
                     Exit Do
             End Select
         Loop

@@ -130,9 +130,11 @@ Public Class AnalogInputForm
         SAP74X_PutMem(&H9100000C, 10.0!, 1)
 
         ' Any status other than 2, 3 or 13 keeps this loop polling. DoEvents keeps the form
-        ' responsive while it waits.
+        ' responsive while it waits: Ai stays disabled, and CloseDevice ends the poll.
+        cmdAi.Enabled = False
         Do
             Application.DoEvents()
+            If Not cmdCloseDevice.Enabled Then Exit Sub
             SAP74X_GetMem(&H91000008, iSts)
 
             ' The error statuses call func_StrbAck before returning, just as the success path does
@@ -140,14 +142,17 @@ Public Class AnalogInputForm
             Select Case (iSts)
                 Case 2
                     lblStatus.Text() = "Data Normalize ERROR!"
+                    cmdAi.Enabled = True
                     func_StrbAck()
                     Exit Sub
                 Case 3
                     lblStatus.Text() = "Data Get ERROR!"
+                    cmdAi.Enabled = True
                     func_StrbAck()
                     Exit Sub
                 Case 13
                     lblStatus.Text() = "Data Get COMPLETE!"
+                    cmdAi.Enabled = True
                     Exit Do
             End Select
         Loop

@@ -113,9 +113,12 @@ Public Class AiExtClk
         SAP74X_PutMem(addr, data2, 1)        '20/DEC/2010
 
         ' Polls the status word until it reads 2, 8 or 18; any other value polls again. DoEvents
-        ' keeps the form painting while it waits.
+        ' keeps the form painting while it waits: AiExtClk stays disabled, and CloseDevice ends
+        ' the poll.
+        cmdAiExtClk.Enabled = False
         While (1)
             Call Windows.Forms.Application.DoEvents()
+            If Not cmdCloseDevice.Enabled Then Exit Sub
 
             '*--- PPC Read Status Area ---*
             Dim iStsAddr As Integer = &H91000008   '20/DEC/2010
@@ -123,16 +126,19 @@ Public Class AiExtClk
             Select Case iSts
                 Case 2
                     lblStatus.Text = "Data Normalize ERROR!"
+                    cmdAiExtClk.Enabled = True
                     Call func_StrbAck()
                     Exit Sub
                 Case 8
                     lblStatus.Text = "Data Get ERROR!"
+                    cmdAiExtClk.Enabled = True
                     Call func_StrbAck()
                     Exit Sub
                 ' Status 18 leaves the loop without acknowledging. The acknowledge comes only
                 ' after both arrays have been read below.
                 Case 18
                     lblStatus.Text = "Data Get COMPLETE!"
+                    cmdAiExtClk.Enabled = True
                     Exit While
             End Select
 
