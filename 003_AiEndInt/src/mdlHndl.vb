@@ -108,8 +108,9 @@ Module mdlHndl
         Loop Until lCntr < 0
 
         If lCntr < 0 Then
-            '*** time-out
+            '*** time-out: strobe off again
             func_StrbAck = False
+            SAP74X_PutMem(HNDL_STRB, STRBOFF, 1)
             Exit Function
         End If
 

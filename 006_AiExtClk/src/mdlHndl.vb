@@ -84,9 +84,10 @@ Module mdlHndl
             '<状態確認>
             i -= 1
         Loop While i >= 0
-        ' A timeout here returns with STRB still at 1.
+        ' A timeout here drops STRB to 0 again before returning.
         If i < 0 Then
             ret = False
+            AP74XDLL.SAP74X_PutMem(HNDL_STRB, STRBOFF, CHKON)
             GoTo ERR_ENDEND
         End If
 
