@@ -37,6 +37,7 @@ Public Class AiTmr
         ret = AP74X_SelBd(iBdNo)
         If ret <> 0 Then
             lblStatus.Text = "AP74X_SelBd Return Code is " + CStr(ret)
+            AP74X_CloseDevice()
             Exit Sub
         End If
 
@@ -44,6 +45,7 @@ Public Class AiTmr
         ret = SAP74X_ResetBd()
         If ret <> 0 Then
             lblStatus.Text = "SAP74X_ResetBd Return Code is " + CStr(ret)
+            AP74X_CloseDevice()
             Exit Sub
         End If
 

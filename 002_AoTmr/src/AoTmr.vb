@@ -42,6 +42,7 @@ Public Class AoTmr
         ret = AP74XDLL.AP74X_SelBd(iBdNo)
         If ret <> 0 Then
             lblStatus.Text = "AP74X_SelBd Return Code is " + CStr(ret)
+            AP74XDLL.AP74X_CloseDevice()
             Exit Sub
         End If
 
@@ -51,6 +52,7 @@ Public Class AoTmr
         ret = AP74XDLL.SAP74X_ResetBd()
         If ret <> 0 Then
             lblStatus.Text = "SAP74X_ResetBd Return Code is " + CStr(ret)
+            AP74XDLL.AP74X_CloseDevice()
             Exit Sub
         End If
 

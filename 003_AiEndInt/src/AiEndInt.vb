@@ -24,10 +24,12 @@ Public Class AiEndInt
             ret = AP74X_SelBd(iBdNo)
             If ret <> 0 Then
                 lblStatus.Text = "AP74X_SelBd Return Code is " & ret
+                AP74X_CloseDevice()
             Else
                 ret = SAP74X_ResetBd()
                 If ret <> 0 Then
                     lblStatus.Text = "SAP74X_ResetBd Return Code is " & ret
+                    AP74X_CloseDevice()
                 Else
                     ' Button states keep the order Open, then Load & Run, then measurement.
                     cmdOpenDevice.Enabled = False

@@ -21,11 +21,13 @@ Public Class AnalogOutputForm
         ret = AP74X_SelBd(iBdNo)
         If ret <> 0 Then
             lblStatus.Text = "AP74X_SelBd Return Code is " & CStr(ret)
+            AP74X_CloseDevice()
             Exit Sub
         End If
         ret = SAP74X_ResetBd()
         If ret <> 0 Then
             lblStatus.Text = "SAP74X_ResetBd Return Code is " & CStr(ret)
+            AP74X_CloseDevice()
             Exit Sub
         End If
 

@@ -48,6 +48,7 @@ Public Class AnalogInputForm
         ret = AP74X_SelBd(iBdNo)
         If (ret <> 0) Then
             lblStatus.Text() = "AP74X_SelBd Return Code is " & ret
+            AP74X_CloseDevice()
             Exit Sub
         End If
 
@@ -55,6 +56,7 @@ Public Class AnalogInputForm
         ret = SAP74X_ResetBd()
         If (ret <> 0) Then
             lblStatus.Text() = "SAP74X_ResetBd Return Code is " & ret
+            AP74X_CloseDevice()
             Exit Sub
         End If
 

@@ -35,6 +35,7 @@ Public Class AiExtClk
         ret = AP74X_SelBd(iBdNo)
         If ret <> 0 Then
             lblStatus.Text = "AP74X_SelBd Return Code is " & ret
+            AP74X_CloseDevice()
             Exit Sub
         End If
 
@@ -42,6 +43,7 @@ Public Class AiExtClk
         ret = SAP74X_ResetBd()
         If ret <> 0 Then
             lblStatus.Text = "SAP74X_ResetBd Return Code is " & ret
+            AP74X_CloseDevice()
             Exit Sub
         End If
 
