@@ -3,7 +3,7 @@ Public Class ErrorTests
 
     <Theory>
     <InlineData("AiTmr", "txtBdNo")> <InlineData("AoTmr", "txtBdNo")> <InlineData("AiEndInt", "txtBdNo")>
-    <InlineData("AnalogOutput", "txtBdNo")> <InlineData("AnalogInput", "BoardNoTextBox")> <InlineData("AiExtClk", "txtBdNo")>
+    <InlineData("AnalogOutput", "txtBdNo")> <InlineData("AnalogInput", "txtBdNo")> <InlineData("AiExtClk", "txtBdNo")>
     Public Sub BoardNumberWithoutABoardStopsOpenDevice(program As String, box As String)
         Make(program)
         Type(box, "3")
@@ -17,7 +17,7 @@ Public Class ErrorTests
     <Theory>
     <InlineData("AiTmr", "txtBdNo")> <InlineData("AiTmr", "txtPeriod")> <InlineData("AoTmr", "txtBdNo")> <InlineData("AoTmr", "txtPeriod")>
     <InlineData("AoTmr", "txtAmp")> <InlineData("AiEndInt", "txtBdNo")> <InlineData("AnalogOutput", "txtBdNo")>
-    <InlineData("AnalogInput", "BoardNoTextBox")> <InlineData("AiExtClk", "txtBdNo")>
+    <InlineData("AnalogInput", "txtBdNo")> <InlineData("AiExtClk", "txtBdNo")>
     Public Sub ClearedBoxGetsItsLastValueBack(program As String, box As String)
         Make(program)
         Dim last = f.Controls(box).Text

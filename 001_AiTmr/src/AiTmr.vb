@@ -15,7 +15,7 @@ Public Class AiTmr
     ''' <summary>
     ''' CInt throws if a text box is not numeric; the defaults are 0 and 100.
     ''' </summary>
-    Private Sub AIRpt1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub AI_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'アポテックボードを操作するためのボードナンバーを格納
         iBdNo = CInt(txtBdNo.Text)
         'アポテックボードの操作周期を格納
@@ -76,11 +76,11 @@ Public Class AiTmr
         End If
         ' AiTmr is enabled once Run succeeds, before the status check below.
         cmdAiTmr.Enabled = True
-        Dim sts As Integer = 0
+        Dim count As Integer = 0
 Reset:  '初期化が終わっているかを確認する
-        sts += 1
+        count += 1
         SAP74X_GetMem(&H91000008, iSts)
-        If sts = 5 And iSts <> 11 Then
+        If count = 5 And iSts <> 11 Then
             lblStatus.Text = "ACRO741-01 Initialyze Error!!!"
             Exit Sub
         End If
@@ -95,11 +95,11 @@ Reset:  '初期化が終わっているかを確認する
         Dim i As Integer                        'カウント
 
         '受け取ったデータをas Label型で学習させる
-        Dim Data() As Label
+        Dim lblData() As Label
         Dim sDataHex(6) As String
 
         'DSPからのデータを格納
-        Data = {lblAinData0, lblAinData1, lblAinData2, lblAinData3, lblAinData4, lblAinData5}
+        lblData = {lblAinData0, lblAinData1, lblAinData2, lblAinData3, lblAinData4, lblAinData5}
 
         'アポテックボード操作周期をメモリにコピーする
         SAP74X_PutMem(&H91000054, iPeriod, 1)
@@ -156,7 +156,7 @@ Data:   SAP74X_GetArray(&H91000028, DTLEN, sData(0))
             '16進数で格納
             sDataHex(i) = Hex(iData(i))
             '1Byteに変換し代入
-            Data(i).Text = "Channel " & CStr(i) & " = " & _
+            lblData(i).Text = "Channel " & CStr(i) & " = " & _
             sDataHex(i).PadLeft(4, "0"c) & "h"
         Next i
     End Sub
@@ -191,7 +191,7 @@ Data:   SAP74X_GetArray(&H91000028, DTLEN, sData(0))
     ''' The period reaches the board only when AiTmr is clicked, so an edit applies to the next
     ''' acquisition.
     ''' </summary>
-    Private Sub TextBox1_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtPeriod.LostFocus
+    Private Sub txtPeriod_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtPeriod.LostFocus
         '実行中にもしアポテックボード操作周期を変えても追跡できるように
         If Not IsNumeric(txtPeriod.Text) Then txtPeriod.Text = iPeriod
         iPeriod = CInt(txtPeriod.Text)

@@ -83,11 +83,11 @@ Public Class AoTmr
         cmdAoTmr.Enabled = True
 
         '  PPC Initialize COMPLETE 
-        Dim cmd As Integer = 0
+        Dim count As Integer = 0
         Do
-            cmd += 1
+            count += 1
             Call AP74XDLL.SAP74X_GetMem(&H91000008, mdlHndl.iSts)
-            If cmd = 5 And mdlHndl.iSts <> 11 Then
+            If count = 5 And mdlHndl.iSts <> 11 Then
                 lblStatus.Text = "ACRO741-01 Initialyze Error!!!"
                 Exit Sub
             End If
@@ -104,7 +104,7 @@ Public Class AoTmr
     ''' Handles cmdAoTmr. Period and amplitude are written before the command word at
     ''' &amp;H9100000C, so they are in place when the commands arrive.
     ''' </summary>
-    Private Sub cmdAioOut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAoTmr.Click
+    Private Sub cmdAoTmr_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAoTmr.Click
 
         '  Set Data
         Call AP74XDLL.SAP74X_PutMem(&H91000054, iPeriod, 1)

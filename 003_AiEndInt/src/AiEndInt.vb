@@ -68,7 +68,7 @@ Public Class AiEndInt
 
     Private Sub cmdAiEndInt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAiEndInt.Click
         Dim i As Integer
-        Dim s(6) As String
+        Dim szData(6) As String
 
         ' The upper bound DTLEN - 1 gives six labels, indexed 0 to 5 to match the loop below.
         Dim lblData() As Label = New Label(DTLEN - 1) {lblAinData0, lblAinData1, lblAinData2 _
@@ -113,10 +113,10 @@ Public Class AiEndInt
         If Not (func_StrbAck()) Then
         Else
             For i = 0 To DTLEN - 1
-                s(i) = Hex(iData(i))
+                szData(i) = Hex(iData(i))
                 ' Example: iData(i) = 255 gives Hex "FF", padded to "00FF", shown as "Channel 0 =
                 ' 00FFh". PadLeft never shortens longer values.
-                lblData(i).Text = "Channel " & i & " = " & s(i).PadLeft(4, "0"c) & "h"
+                lblData(i).Text = "Channel " & i & " = " & szData(i).PadLeft(4, "0"c) & "h"
             Next i
             Exit Sub
         End If

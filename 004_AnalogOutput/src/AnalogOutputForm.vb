@@ -52,11 +52,11 @@ Public Class AnalogOutputForm
 
         cmdAo.Enabled = True
 
-        Dim MyData As Integer = 0
+        Dim count As Integer = 0
         Do
-            MyData += 1
+            count += 1
             SAP74X_GetMem(&H91000008, iSts)
-            If (MyData = 5) And (iSts <> 11) Then
+            If (count = 5) And (iSts <> 11) Then
                 lblStatus.Text = "ACRO741-01 Initialyze Error!!!"
                 Exit Sub
             End If
@@ -68,12 +68,12 @@ Public Class AnalogOutputForm
 
     Private Sub cmdAo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAo.Click
         Dim I As Integer
-        Dim TextBoxName() As TextBox = {txtAO0, txtAO1, txtAO2, txtAO3}
+        Dim txtAO() As TextBox = {txtAO0, txtAO1, txtAO2, txtAO3}
 
         For I = 0 To 3
             ' Val reads the leading number and gives 0 for text without one, e.g. "1.5V" gives 1.5
             ' and "abc" gives 0.
-            sData(I) = Val(TextBoxName(I).Text)
+            sData(I) = Val(txtAO(I).Text)
         Next
         ' Sends all four channel values as one block of DTLEN singles starting at sData(0);
         ' sData(4) is never sent.

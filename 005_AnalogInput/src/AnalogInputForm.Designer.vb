@@ -28,7 +28,7 @@ Partial Class AnalogInputForm
         Me.lblAinData2 = New System.Windows.Forms.Label
         Me.lblAinData1 = New System.Windows.Forms.Label
         Me.lblAinData0 = New System.Windows.Forms.Label
-        Me.BoardNoTextBox = New System.Windows.Forms.TextBox
+        Me.txtBdNo = New System.Windows.Forms.TextBox
         Me.Label2 = New System.Windows.Forms.Label
         Me.cmdExit = New System.Windows.Forms.Button
         Me.cmdCloseDevice = New System.Windows.Forms.Button
@@ -86,15 +86,15 @@ Partial Class AnalogInputForm
         Me.lblAinData0.TabIndex = 39
         Me.lblAinData0.Text = "Channel 0 = 0000h"
         '
-        'BoardNoTextBox
+        'txtBdNo
         '
-        Me.BoardNoTextBox.Font = New System.Drawing.Font("Consolas", 14.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.BoardNoTextBox.Location = New System.Drawing.Point(236, 33)
-        Me.BoardNoTextBox.Name = "BoardNoTextBox"
-        Me.BoardNoTextBox.Size = New System.Drawing.Size(77, 30)
-        Me.BoardNoTextBox.TabIndex = 37
-        Me.BoardNoTextBox.Text = "0"
-        Me.BoardNoTextBox.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.txtBdNo.Font = New System.Drawing.Font("Consolas", 14.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.txtBdNo.Location = New System.Drawing.Point(236, 33)
+        Me.txtBdNo.Name = "txtBdNo"
+        Me.txtBdNo.Size = New System.Drawing.Size(77, 30)
+        Me.txtBdNo.TabIndex = 37
+        Me.txtBdNo.Text = "0"
+        Me.txtBdNo.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         '
         'Label2
         '
@@ -184,7 +184,7 @@ Partial Class AnalogInputForm
         Me.Controls.Add(Me.lblAinData2)
         Me.Controls.Add(Me.lblAinData1)
         Me.Controls.Add(Me.lblAinData0)
-        Me.Controls.Add(Me.BoardNoTextBox)
+        Me.Controls.Add(Me.txtBdNo)
         Me.Controls.Add(Me.Label2)
         Me.Controls.Add(Me.cmdExit)
         Me.Controls.Add(Me.cmdCloseDevice)
@@ -206,7 +206,7 @@ Partial Class AnalogInputForm
     Friend WithEvents lblAinData2 As System.Windows.Forms.Label
     Friend WithEvents lblAinData1 As System.Windows.Forms.Label
     Friend WithEvents lblAinData0 As System.Windows.Forms.Label
-    Friend WithEvents BoardNoTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents txtBdNo As System.Windows.Forms.TextBox
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents cmdExit As System.Windows.Forms.Button
     Friend WithEvents cmdCloseDevice As System.Windows.Forms.Button

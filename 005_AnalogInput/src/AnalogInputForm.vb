@@ -28,7 +28,7 @@ Public Class AnalogInputForm
     ' ----------------------------------------------
     Private Sub AI_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Set control values
-        iBdNo = BoardNoTextBox.Text()
+        iBdNo = txtBdNo.Text()
         szPpcPrg = func_GetAbovePath4(Application.StartupPath()) & "\PPC\Bin\PPC.elf"
     End Sub
 
@@ -71,7 +71,7 @@ Public Class AnalogInputForm
     '
     ' ----------------------------------------------
     Private Sub cmdLoadRun_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdLoadRun.Click
-        Dim iWaitTime As Integer
+        Dim count As Integer
         ' Board Load
         ret = SAP74X_Load(szPpcPrg)
         If (ret <> 0) Then
@@ -92,12 +92,12 @@ Public Class AnalogInputForm
         cmdAi.Enabled = True
 
         ' Board Initialize
-        iWaitTime = 0
+        count = 0
 
         Do
-            iWaitTime += 1
+            count += 1
             SAP74X_GetMem(&H91000008, iSts)
-            If (iWaitTime = 5 And iSts <> 11) Then
+            If (count = 5 And iSts <> 11) Then
                 lblStatus.Text() = "ACRO741-01 Initialyze Error!!!"
                 Exit Sub
             End If
@@ -207,10 +207,10 @@ Public Class AnalogInputForm
     ' ----------------------------------------------
     '  GotFocus/LostFocus events
     ' ----------------------------------------------
-    Private Sub txtBdNo_LostFocus(ByVal sender As Object, ByVal e As EventArgs) Handles BoardNoTextBox.LostFocus
+    Private Sub txtBdNo_LostFocus(ByVal sender As Object, ByVal e As EventArgs) Handles txtBdNo.LostFocus
         ' Get Board Number
-        If Not IsNumeric(BoardNoTextBox.Text()) Then BoardNoTextBox.Text() = iBdNo
-        iBdNo = BoardNoTextBox.Text()
+        If Not IsNumeric(txtBdNo.Text()) Then txtBdNo.Text() = iBdNo
+        iBdNo = txtBdNo.Text()
     End Sub
 
 End Class

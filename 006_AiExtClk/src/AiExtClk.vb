@@ -73,11 +73,11 @@ Public Class AiExtClk
         cmdAiExtClk.Enabled = True
 
         Dim iStsAddr As Integer = &H91000008   '20/DEC/2010
-        Dim nStatus As Integer = 0                'Initial value
+        Dim count As Integer = 0                'Initial value
         Do
-            nStatus += 1
+            count += 1
             SAP74X_GetMem(iStsAddr, iSts) '20/DEC/2010
-            If (nStatus = 5 And iSts <> 11) Then
+            If (count = 5 And iSts <> 11) Then
                 lblStatus.Text = "ACRO741-01 Initialyze Error!!!"
                 Exit Sub
             End If
