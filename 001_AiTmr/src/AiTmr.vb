@@ -156,7 +156,7 @@ Data:   SAP74X_GetArray(&H91000028, DTLEN, sData(0))
             '16進数で格納
             sDataHex(i) = Hex(iData(i))
             '1Byteに変換し代入
-            lblData(i).Text = "Channel " & CStr(i) & " = " & _
+            lblData(i).Text = "Channel " & i & " = " & _
             sDataHex(i).PadLeft(4, "0"c) & "h"
         Next i
     End Sub

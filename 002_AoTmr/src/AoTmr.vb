@@ -110,7 +110,6 @@ Public Class AoTmr
         Call AP74XDLL.SAP74X_PutMem(&H91000054, iPeriod, 1)
         Call AP74XDLL.SAP74X_PutMem(&H91000058, sAmp, 1)
 
-        Dim cmd As Integer
         Call AP74XDLL.SAP74X_PutMem(&H91000000, 0, 1)
         Call AP74XDLL.SAP74X_PutMem(&H9100000C, CSng(7), 1)
         Call AP74XDLL.SAP74X_PutMem(&H9100000C, CSng(10), 1)

@@ -15,18 +15,18 @@ Public Class AnalogOutputForm
     Private Sub cmdOpenDevice_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOpenDevice.Click
         ret = AP74X_OpenDevice
         If ret <> 0 Then
-            lblStatus.Text = "AP74X_OpenDevice Return Code is " & CStr(ret)
+            lblStatus.Text = "AP74X_OpenDevice Return Code is " & ret
             Exit Sub
         End If
         ret = AP74X_SelBd(iBdNo)
         If ret <> 0 Then
-            lblStatus.Text = "AP74X_SelBd Return Code is " & CStr(ret)
+            lblStatus.Text = "AP74X_SelBd Return Code is " & ret
             AP74X_CloseDevice()
             Exit Sub
         End If
         ret = SAP74X_ResetBd()
         If ret <> 0 Then
-            lblStatus.Text = "SAP74X_ResetBd Return Code is " & CStr(ret)
+            lblStatus.Text = "SAP74X_ResetBd Return Code is " & ret
             AP74X_CloseDevice()
             Exit Sub
         End If
@@ -41,12 +41,12 @@ Public Class AnalogOutputForm
     Private Sub cmdLoadRun_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdLoadRun.Click
         ret = SAP74X_Load(szPpcPrg)
         If ret <> 0 Then
-            lblStatus.Text = "AP74X_Load Return Code is " & CStr(ret)
+            lblStatus.Text = "AP74X_Load Return Code is " & ret
             Exit Sub
         End If
         ret = SAP74X_Run()
         If ret <> 0 Then
-            lblStatus.Text = "AP74X_Run Return Code is " & CStr(ret)
+            lblStatus.Text = "AP74X_Run Return Code is " & ret
             Exit Sub
         End If
 

@@ -72,11 +72,10 @@ Public Class AiExtClk
         ' Enabled as soon as Run returns 0, before the status read below.
         cmdAiExtClk.Enabled = True
 
-        Dim iStsAddr As Integer = &H91000008   '20/DEC/2010
         Dim count As Integer = 0                'Initial value
         Do
             count += 1
-            SAP74X_GetMem(iStsAddr, iSts) '20/DEC/2010
+            SAP74X_GetMem(&H91000008, iSts) '20/DEC/2010
             If (count = 5 And iSts <> 11) Then
                 lblStatus.Text = "ACRO741-01 Initialyze Error!!!"
                 Exit Sub
@@ -101,18 +100,11 @@ Public Class AiExtClk
         lblAin(5) = lblAinData5
 
         '*--- Mode Set Function Call ---*                          '20/DEC/2010
-        Dim addr As Integer = &H91000000   '20/DEC/2010
-        Dim data1 As Integer = &H0   '20/DEC/2010
-        SAP74X_PutMem(addr, data1, 1)     '20/DEC/2010
+        SAP74X_PutMem(&H91000000, 0, 1)     '20/DEC/2010
         '*--- Channel No.Set Function Call ---*
-        addr = &H9100000C         '20/DEC/2010
-        ' Declared Single, so &H4 is passed as 4.0.
-        Dim data2 As Single = &H4   '20/DEC/2010
-        SAP74X_PutMem(addr, data2, 1)    '20/DEC/2010
+        SAP74X_PutMem(&H9100000C, 4.0!, 1)    '20/DEC/2010
         '*--- Interval Set Function Call ---*
-        addr = &H9100000C           '20/DEC/2010
-        data2 = &HA  '20/DEC/2010
-        SAP74X_PutMem(addr, data2, 1)        '20/DEC/2010
+        SAP74X_PutMem(&H9100000C, 10.0!, 1)        '20/DEC/2010
 
         ' Polls the status word until it reads 2, 8 or 18; any other value polls again. DoEvents
         ' keeps the form painting while it waits: AiExtClk stays disabled, and CloseDevice ends
@@ -123,8 +115,7 @@ Public Class AiExtClk
             If Not cmdCloseDevice.Enabled Then Exit Sub
 
             '*--- PPC Read Status Area ---*
-            Dim iStsAddr As Integer = &H91000008   '20/DEC/2010
-            SAP74X_GetMem(iStsAddr, iSts)
+            SAP74X_GetMem(&H91000008, iSts)
             Select Case iSts
                 Case 2
                     lblStatus.Text = "Data Normalize ERROR!"
@@ -147,10 +138,8 @@ Public Class AiExtClk
         End While
 
         '*--- 6byte Data Get ---*
-        Dim iDataSraddr As Integer = &H91000028   '20/DEC/2010
-        SAP74X_GetArray(iDataSraddr, 6, sData(0))         '20/DEC/2010
-        Dim iDataOraddr As Integer = &H91000010   '20/DEC/2010
-        SAP74X_GetArray(iDataOraddr, 6, iData(0))         '20/DEC/2010
+        SAP74X_GetArray(&H91000028, 6, sData(0))         '20/DEC/2010
+        SAP74X_GetArray(&H91000010, 6, iData(0))         '20/DEC/2010
 
         '*--- Handshake ---*
         If (func_StrbAck() = False) Then
@@ -170,10 +159,7 @@ Public Class AiExtClk
     Private Sub cmdCloseDevice_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCloseDevice.Click
 
         '*--- Close Request Set Function Call ---*
-        Dim addr As Integer = &H9100000C
-        ' Declared Single, so this is passed as 99.0.
-        Dim data As Single = &H63
-        SAP74X_PutMem(addr, data, 1)                         '20/DEC/2010
+        SAP74X_PutMem(&H9100000C, 99.0!, 1)                         '20/DEC/2010
 
         '*--- Device Close ---*
         AP74X_CloseDevice()

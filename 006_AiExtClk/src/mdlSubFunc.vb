@@ -105,13 +105,11 @@ Module mdlSubFunc
         ' VB's InStrRev does, and lStart counts from the end too. A one-character needle found
         ' there has Len - result characters before it. InStr returns 0 when nothing is found,
         ' returns lStart when szString2 is empty, and throws when lStart is below 1.
-        Dim lockup As Long
 
         '---   文字列を反転したものを Instr 関数に与える --- 
         szString2 = func_StrReverse(szString2)
         szString1 = func_StrReverse(szString1)
-        lockup = InStr(lStart, szString1, szString2, enumCompare)
-        func_InStrRev = lockup
+        func_InStrRev = InStr(lStart, szString1, szString2, enumCompare)
     End Function
 
     '************************************************************************
@@ -120,15 +118,14 @@ Module mdlSubFunc
     '戻値:文字列      反転後の文字列
     'NOTE:*********************************************************************
     Private Function func_StrReverse(ByVal szDest As String) As String
-        Dim sztmp, szReverse As String
+        Dim szReverse As String
         Dim i As Long
 
         szReverse = ""
 
         ' Len of Nothing is 0, so Nothing reverses to "".
         For i = Len(szDest) To 1 Step -1
-            sztmp = Mid(szDest, i, 1)
-            szReverse = szReverse & sztmp
+            szReverse = szReverse & Mid(szDest, i, 1)
         Next i
 
         func_StrReverse = szReverse
