@@ -28,14 +28,14 @@ Public Class AiTmr
     Private Sub cmdOpenDevice_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOpenDevice.Click
         '拡張スロットにあるアポテクを見つけるID
         ret = AP74X_OpenDevice()
-        If ret <> 0 Then
+        If ret <> RTOK Then
             lblStatus.Text = "AP74X_OpenDevice Return Code is " + CStr(ret)
             Exit Sub
         End If
 
         'ボードナンバーの設定。拡張スロットにあるアポテック１枚構成なら０にしてください。
         ret = AP74X_SelBd(iBdNo)
-        If ret <> 0 Then
+        If ret <> RTOK Then
             lblStatus.Text = "AP74X_SelBd Return Code is " + CStr(ret)
             AP74X_CloseDevice()
             Exit Sub
@@ -43,7 +43,7 @@ Public Class AiTmr
 
         'アポテックをRESETにする
         ret = SAP74X_ResetBd()
-        If ret <> 0 Then
+        If ret <> RTOK Then
             lblStatus.Text = "SAP74X_ResetBd Return Code is " + CStr(ret)
             AP74X_CloseDevice()
             Exit Sub
@@ -62,7 +62,7 @@ Public Class AiTmr
                                  ByVal e As System.EventArgs) Handles cmdLoadRun.Click
         'アポテックを書き込む。
         ret = SAP74X_Load(szPpcPrg)
-        If ret <> 0 Then
+        If ret <> RTOK Then
             lblStatus.Text = "AP74X_Load Return Code is " + CStr(ret)
             Exit Sub
         End If
@@ -70,7 +70,7 @@ Public Class AiTmr
         'PPCを起動させ、ACRO741を初期化する。
         '初期化が終わる頃にはアポテック内のLEDは緑色に点灯する。
         ret = SAP74X_Run()
-        If ret <> 0 Then
+        If ret <> RTOK Then
             lblStatus.Text = "AP74X_Run Return Code is " + CStr(ret)
             Exit Sub
         End If
@@ -79,7 +79,7 @@ Public Class AiTmr
         Dim count As Integer = 0
 Reset:  '初期化が終わっているかを確認する
         count += 1
-        SAP74X_GetMem(&H91000008, iSts)
+        SAP74X_GetMem(HNDL_STS, iSts)
         If count = 5 And iSts <> 11 Then
             lblStatus.Text = "ACRO741-01 Initialyze Error!!!"
             Exit Sub
@@ -102,13 +102,13 @@ Reset:  '初期化が終わっているかを確認する
         lblData = {lblAinData0, lblAinData1, lblAinData2, lblAinData3, lblAinData4, lblAinData5}
 
         'アポテックボード操作周期をメモリにコピーする
-        SAP74X_PutMem(&H91000054, iPeriod, 1)
+        SAP74X_PutMem(HNDL_PROD, iPeriod, CHKON)
         'チャンネルNo. [0-5]をメモリにコピー
-        SAP74X_PutMem(&H91000000, 0, 1)
+        SAP74X_PutMem(HNDL_STRB, STRBOFF, CHKON)
         'メモリアドレス(MEM_AILEVEL)に書き込む。RANGEは5Vです。
-        SAP74X_PutMem(&H9100000C, 5.0F, 1)
+        SAP74X_PutMem(HNDL_REQ, CMD_AITMR, CHKON)
         'メモリアドレス(MEM_AILEVEL)に書き込む。RANGEは10Vです。
-        SAP74X_PutMem(&H9100000C, 10.0F, 1)
+        SAP74X_PutMem(HNDL_REQ, CMD_DMY, CHKON)
         ' AiTmr stays disabled while this one polls.
         cmdAiTmr.Enabled = False
         'フラグポーリング(Pauper)らしき事をする。メモリ値をiSts変数にコピー
@@ -116,7 +116,7 @@ STS:    Application.DoEvents()
         ' DoEvents before each read keeps the form responsive while the status word at &H91000008
         ' is polled; CloseDevice clicked meanwhile ends the poll.
         If Not cmdCloseDevice.Enabled Then Exit Sub
-        SAP74X_GetMem(&H91000008, iSts)
+        SAP74X_GetMem(HNDL_STS, iSts)
         ' Any other status than 2, 6 or 16 loops back to STS.
         Select Case iSts
             Case 2
@@ -142,10 +142,10 @@ STS:    Application.DoEvents()
         '①メモリコマンドの送り先 MEM_AIDATA
         '②データサイズ DTLEN
         '③データを受け取るメモリアドレス sdata(0)
-Data:   SAP74X_GetArray(&H91000028, DTLEN, sData(0))
+Data:   SAP74X_GetArray(HNDL_ADDTF, DTLEN, sData(0))
         'MEM_DTCNTにはデータ数が入っているため
         '数値として受け取る
-        SAP74X_GetArray(&H91000010, DTLEN, iData(0))
+        SAP74X_GetArray(HNDL_ADDTB, DTLEN, iData(0))
         '取る物を確定するのでアポテックに伝える
         If func_StrbAck() = False Then
             lblStatus.Text = "Handling Error"
@@ -164,7 +164,7 @@ Data:   SAP74X_GetArray(&H91000028, DTLEN, sData(0))
     Private Sub cmdCloseDevice_Click(ByVal sender As System.Object, _
                                      ByVal e As System.EventArgs) Handles cmdCloseDevice.Click
         '終わるときはアポテックを切りアプリケーション終了
-        SAP74X_PutMem(&H9100000C, 99.0F, 1)
+        SAP74X_PutMem(HNDL_REQ, CMD_EXIT, CHKON)
         AP74X_CloseDevice()
         cmdCloseDevice.Enabled = False
         cmdOpenDevice.Enabled = True

@@ -31,7 +31,7 @@ Public Class AoTmr
         ret = AP74XDLL.AP74X_OpenDevice()
         ' Any nonzero return stops here and leaves the buttons unchanged, so Open can be tried
         ' again.
-        If ret <> 0 Then
+        If ret <> AP74XDLL.RTOK Then
             lblStatus.Text = "AP74X_OpenDevice Return Code is " + CStr(ret)
             Exit Sub
         End If
@@ -40,7 +40,7 @@ Public Class AoTmr
         '  Board Select
         '  -------------
         ret = AP74XDLL.AP74X_SelBd(iBdNo)
-        If ret <> 0 Then
+        If ret <> AP74XDLL.RTOK Then
             lblStatus.Text = "AP74X_SelBd Return Code is " + CStr(ret)
             AP74XDLL.AP74X_CloseDevice()
             Exit Sub
@@ -50,7 +50,7 @@ Public Class AoTmr
         '  SAP74X_ResetBd
         '  -------------------
         ret = AP74XDLL.SAP74X_ResetBd()
-        If ret <> 0 Then
+        If ret <> AP74XDLL.RTOK Then
             lblStatus.Text = "SAP74X_ResetBd Return Code is " + CStr(ret)
             AP74XDLL.AP74X_CloseDevice()
             Exit Sub
@@ -68,14 +68,14 @@ Public Class AoTmr
     Private Sub cmdLoadRun_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdLoadRun.Click
         ' PPC program LOAD
         ret = AP74XDLL.SAP74X_Load(szPpcPrg)
-        If ret <> 0 Then
+        If ret <> AP74XDLL.RTOK Then
             lblStatus.Text = "AP74X_Load Return Code is " + CStr(ret)
             Exit Sub
         End If
 
         '  Run PPC program
         ret = AP74XDLL.SAP74X_Run()
-        If ret <> 0 Then
+        If ret <> AP74XDLL.RTOK Then
             lblStatus.Text = "AP74X_Run Return Code is " + CStr(ret)
             Exit Sub
         End If
@@ -86,7 +86,7 @@ Public Class AoTmr
         Dim count As Integer = 0
         Do
             count += 1
-            Call AP74XDLL.SAP74X_GetMem(&H91000008, mdlHndl.iSts)
+            Call AP74XDLL.SAP74X_GetMem(mdlHndl.HNDL_STS, mdlHndl.iSts)
             If count = 5 And mdlHndl.iSts <> 11 Then
                 lblStatus.Text = "ACRO741-01 Initialyze Error!!!"
                 Exit Sub
@@ -107,12 +107,12 @@ Public Class AoTmr
     Private Sub cmdAoTmr_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAoTmr.Click
 
         '  Set Data
-        Call AP74XDLL.SAP74X_PutMem(&H91000054, iPeriod, 1)
-        Call AP74XDLL.SAP74X_PutMem(&H91000058, sAmp, 1)
+        Call AP74XDLL.SAP74X_PutMem(mdlHndl.HNDL_PROD, iPeriod, mdlHndl.CHKON)
+        Call AP74XDLL.SAP74X_PutMem(mdlHndl.HNDL_AMP, sAmp, mdlHndl.CHKON)
 
-        Call AP74XDLL.SAP74X_PutMem(&H91000000, 0, 1)
-        Call AP74XDLL.SAP74X_PutMem(&H9100000C, CSng(7), 1)
-        Call AP74XDLL.SAP74X_PutMem(&H9100000C, CSng(10), 1)
+        Call AP74XDLL.SAP74X_PutMem(mdlHndl.HNDL_STRB, mdlHndl.STRBOFF, mdlHndl.CHKON)
+        Call AP74XDLL.SAP74X_PutMem(mdlHndl.HNDL_REQ, mdlHndl.CMD_AOTMR, mdlHndl.CHKON)
+        Call AP74XDLL.SAP74X_PutMem(mdlHndl.HNDL_REQ, mdlHndl.CMD_DMY, mdlHndl.CHKON)
 
         ' Polls the status word until it reads 4, 5, 7 or 15; any other value keeps looping.
         ' DoEvents keeps the form responsive, so other buttons can be clicked while this runs:
@@ -122,7 +122,7 @@ Public Class AoTmr
             System.Windows.Forms.Application.DoEvents()
             If Not cmdCloseDevice.Enabled Then Exit Sub
 
-            Call AP74XDLL.SAP74X_GetMem(&H91000008, mdlHndl.iSts)
+            Call AP74XDLL.SAP74X_GetMem(mdlHndl.HNDL_STS, mdlHndl.iSts)
 
             Select Case mdlHndl.iSts
                 Case 4  '  Data Normalize Error
@@ -158,7 +158,7 @@ Public Class AoTmr
 
     Private Sub cmdCloseDevice_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCloseDevice.Click
         '  Set STOP Data using AP74XDLL.SAP74X_PutMem
-        Call AP74XDLL.SAP74X_PutMem(&H9100000C, CSng(99), 1)
+        Call AP74XDLL.SAP74X_PutMem(mdlHndl.HNDL_REQ, mdlHndl.CMD_EXIT, mdlHndl.CHKON)
 
         '  -------------------
         '  AP74X_CloseDevice

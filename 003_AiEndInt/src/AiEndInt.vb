@@ -18,16 +18,16 @@ Public Class AiEndInt
 
     Private Sub cmdOpenDevice_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOpenDevice.Click
         ret = AP74X_OpenDevice()
-        If ret <> 0 Then
+        If ret <> RTOK Then
             lblStatus.Text = "AP74X_OpenDevice Return Code is " & ret
         Else
             ret = AP74X_SelBd(iBdNo)
-            If ret <> 0 Then
+            If ret <> RTOK Then
                 lblStatus.Text = "AP74X_SelBd Return Code is " & ret
                 AP74X_CloseDevice()
             Else
                 ret = SAP74X_ResetBd()
-                If ret <> 0 Then
+                If ret <> RTOK Then
                     lblStatus.Text = "SAP74X_ResetBd Return Code is " & ret
                     AP74X_CloseDevice()
                 Else
@@ -43,18 +43,18 @@ Public Class AiEndInt
 
     Private Sub cmdLoadRun_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdLoadRun.Click
         ret = SAP74X_Load(szPpcPrg)
-        If ret <> 0 Then
+        If ret <> RTOK Then
             lblStatus.Text = "AP74X_Load Return Code is " & ret
         Else
             ret = SAP74X_Run()
-            If ret <> 0 Then
+            If ret <> RTOK Then
                 lblStatus.Text = "AP74X_Run Return Code is " & ret
             Else
                 cmdAiEndInt.Enabled = True
                 Dim count As Integer = 0
                 Do
                     count += 1
-                    SAP74X_GetMem(&H91000008, iSts)
+                    SAP74X_GetMem(HNDL_STS, iSts)
                     If (count = 5 And iSts <> 11) Then
                         lblStatus.Text = "ACRO741-01 Initialyze Error!!!"
                         Exit Sub
@@ -74,9 +74,9 @@ Public Class AiEndInt
         Dim lblData() As Label = New Label(DTLEN - 1) {lblAinData0, lblAinData1, lblAinData2 _
                                                              , lblAinData3, lblAinData4, lblAinData5}
 
-        SAP74X_PutMem(&H91000000, 0, 1)
-        SAP74X_PutMem(&H9100000C, 3.0!, 1)
-        SAP74X_PutMem(&H9100000C, 10.0!, 1)
+        SAP74X_PutMem(HNDL_STRB, STRBOFF, CHKON)
+        SAP74X_PutMem(HNDL_REQ, CMD_AIENDINT, CHKON)
+        SAP74X_PutMem(HNDL_REQ, CMD_DMY, CHKON)
 
         ' Polls until the status at &H91000008 is &H2, &H9 or &H13; any other value keeps the loop
         ' going. DoEvents keeps the form responsive meanwhile: AiEndInt stays disabled, and
@@ -85,7 +85,7 @@ Public Class AiEndInt
         While (1)
             Application.DoEvents()
             If Not cmdCloseDevice.Enabled Then Exit Sub
-            SAP74X_GetMem(&H91000008, iSts)
+            SAP74X_GetMem(HNDL_STS, iSts)
             Select Case iSts
 
                 Case &H2 'R
@@ -107,8 +107,8 @@ Public Class AiEndInt
             End Select
         End While
 
-        SAP74X_GetArray(&H91000028, &H6, sData(0))
-        SAP74X_GetArray(&H91000010, &H6, iData(0))
+        SAP74X_GetArray(HNDL_ADDTF, DTLEN, sData(0))
+        SAP74X_GetArray(HNDL_ADDTB, DTLEN, iData(0))
         'Start Handshake
         If Not (func_StrbAck()) Then
         Else
@@ -126,7 +126,7 @@ Public Class AiEndInt
     End Sub
 
     Private Sub cmdCloseDevice_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCloseDevice.Click
-        SAP74X_PutMem(&H9100000C, 99.0!, 1)
+        SAP74X_PutMem(HNDL_REQ, CMD_EXIT, CHKON)
         AP74X_CloseDevice()
         cmdCloseDevice.Enabled = False
         cmdOpenDevice.Enabled = True

@@ -62,7 +62,7 @@ Module mdlHndl
             ' Preset to a value that does not end the wait, so a read that leaves iData unchanged
             ' cannot pass as ACK.
             iData = 1
-            If SAP74X_GetMem(HNDL_ACK, iData) <> 0 Then
+            If SAP74X_GetMem(HNDL_ACK, iData) <> RTOK Then
                 func_StrbAck = False
                 Exit Function
             End If
@@ -84,7 +84,7 @@ Module mdlHndl
         End If
 
         '*** strobe on
-        If SAP74X_PutMem(HNDL_STRB, STRBON, 1) <> 0 Then
+        If SAP74X_PutMem(HNDL_STRB, STRBON, CHKON) <> RTOK Then
             func_StrbAck = False
             Exit Function
         End If
@@ -94,7 +94,7 @@ Module mdlHndl
         Do
             ' Preset opposite to the awaited 1 for the same reason.
             iData = 0
-            If SAP74X_GetMem(HNDL_ACK, iData) <> 0 Then
+            If SAP74X_GetMem(HNDL_ACK, iData) <> RTOK Then
                 func_StrbAck = False
                 Exit Function
             End If
@@ -110,12 +110,12 @@ Module mdlHndl
         If lCntr < 0 Then
             '*** time-out: strobe off again
             func_StrbAck = False
-            SAP74X_PutMem(HNDL_STRB, STRBOFF, 1)
+            SAP74X_PutMem(HNDL_STRB, STRBOFF, CHKON)
             Exit Function
         End If
 
         '*** strobe off
-        If SAP74X_PutMem(HNDL_STRB, STRBOFF, 1) <> 0 Then
+        If SAP74X_PutMem(HNDL_STRB, STRBOFF, CHKON) <> RTOK Then
             func_StrbAck = False
             Exit Function
         End If
@@ -125,7 +125,7 @@ Module mdlHndl
         Do
             ' iSts is module-wide, so after return it holds the last status read, which is 0 on
             ' success.
-            If SAP74X_GetMem(HNDL_STS, iSts) <> 0 Then
+            If SAP74X_GetMem(HNDL_STS, iSts) <> RTOK Then
                 func_StrbAck = False
                 Exit Function
             End If

@@ -14,18 +14,18 @@ Public Class AnalogOutputForm
 
     Private Sub cmdOpenDevice_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOpenDevice.Click
         ret = AP74X_OpenDevice
-        If ret <> 0 Then
+        If ret <> RTOK Then
             lblStatus.Text = "AP74X_OpenDevice Return Code is " & ret
             Exit Sub
         End If
         ret = AP74X_SelBd(iBdNo)
-        If ret <> 0 Then
+        If ret <> RTOK Then
             lblStatus.Text = "AP74X_SelBd Return Code is " & ret
             AP74X_CloseDevice()
             Exit Sub
         End If
         ret = SAP74X_ResetBd()
-        If ret <> 0 Then
+        If ret <> RTOK Then
             lblStatus.Text = "SAP74X_ResetBd Return Code is " & ret
             AP74X_CloseDevice()
             Exit Sub
@@ -40,12 +40,12 @@ Public Class AnalogOutputForm
 
     Private Sub cmdLoadRun_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdLoadRun.Click
         ret = SAP74X_Load(szPpcPrg)
-        If ret <> 0 Then
+        If ret <> RTOK Then
             lblStatus.Text = "AP74X_Load Return Code is " & ret
             Exit Sub
         End If
         ret = SAP74X_Run()
-        If ret <> 0 Then
+        If ret <> RTOK Then
             lblStatus.Text = "AP74X_Run Return Code is " & ret
             Exit Sub
         End If
@@ -55,7 +55,7 @@ Public Class AnalogOutputForm
         Dim count As Integer = 0
         Do
             count += 1
-            SAP74X_GetMem(&H91000008, iSts)
+            SAP74X_GetMem(HNDL_STS, iSts)
             If (count = 5) And (iSts <> 11) Then
                 lblStatus.Text = "ACRO741-01 Initialyze Error!!!"
                 Exit Sub
@@ -70,20 +70,20 @@ Public Class AnalogOutputForm
         Dim I As Integer
         Dim txtAO() As TextBox = {txtAO0, txtAO1, txtAO2, txtAO3}
 
-        For I = 0 To 3
+        For I = 0 To DTLEN - 1
             ' Val reads the leading number and gives 0 for text without one, e.g. "1.5V" gives 1.5
             ' and "abc" gives 0.
             sData(I) = Val(txtAO(I).Text)
         Next
         ' Sends all four channel values as one block of DTLEN singles starting at sData(0);
         ' sData(4) is never sent.
-        SAP74X_PutArray(&H91000040, DTLEN, sData(0), 1)
+        SAP74X_PutArray(HNDL_DADTF, DTLEN, sData(0), CHKON)
 
         '出力データ設定
-        SAP74X_PutMem(&H91000000, 0, 1)                   'シーケンス番号設定
+        SAP74X_PutMem(HNDL_STRB, STRBOFF, CHKON)                   'シーケンス番号設定
         ' Mode 6 is written before mode 10 to the same address; keep this order.
-        SAP74X_PutMem(&H9100000C, 6.0F, 1)                '処理モード設定
-        SAP74X_PutMem(&H9100000C, 10.0F, 1)               '処理モード設定
+        SAP74X_PutMem(HNDL_REQ, CMD_AO, CHKON)                '処理モード設定
+        SAP74X_PutMem(HNDL_REQ, CMD_DMY, CHKON)               '処理モード設定
 
         ' Polls the status word until it reads 4, 5 or 15; any other value keeps looping, and
         ' DoEvents keeps the form responsive meanwhile: Ao stays disabled, and CloseDevice ends
@@ -92,7 +92,7 @@ Public Class AnalogOutputForm
         Do
             Application.DoEvents()
             If Not cmdCloseDevice.Enabled Then Exit Sub
-            SAP74X_GetMem(&H91000008, iSts)
+            SAP74X_GetMem(HNDL_STS, iSts)
             Select Case iSts
                 Case 4
                     lblStatus.Text = "Data Normalize ERROR!"
@@ -120,7 +120,7 @@ Public Class AnalogOutputForm
     End Sub
 
     Private Sub cmdCloseDevice_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCloseDevice.Click
-        SAP74X_PutMem(&H9100000C, 99.0F, 1)
+        SAP74X_PutMem(HNDL_REQ, CMD_EXIT, CHKON)
         AP74X_CloseDevice()
         cmdCloseDevice.Enabled = False
         cmdOpenDevice.Enabled = True

@@ -39,14 +39,14 @@ Public Class AnalogInputForm
         ' Device open
         ret = AP74X_OpenDevice()
         ' On any failure the buttons stay as they were, so OpenDevice can be pressed again.
-        If (ret <> 0) Then
+        If (ret <> RTOK) Then
             lblStatus.Text() = "AP74X_OpenDevice Return Code is " & ret
             Exit Sub
         End If
 
         ' Board Select
         ret = AP74X_SelBd(iBdNo)
-        If (ret <> 0) Then
+        If (ret <> RTOK) Then
             lblStatus.Text() = "AP74X_SelBd Return Code is " & ret
             AP74X_CloseDevice()
             Exit Sub
@@ -54,7 +54,7 @@ Public Class AnalogInputForm
 
         ' Reset Board
         ret = SAP74X_ResetBd()
-        If (ret <> 0) Then
+        If (ret <> RTOK) Then
             lblStatus.Text() = "SAP74X_ResetBd Return Code is " & ret
             AP74X_CloseDevice()
             Exit Sub
@@ -74,14 +74,14 @@ Public Class AnalogInputForm
         Dim count As Integer
         ' Board Load
         ret = SAP74X_Load(szPpcPrg)
-        If (ret <> 0) Then
+        If (ret <> RTOK) Then
             lblStatus.Text() = "AP74X_Load Return Code is " & ret
             Exit Sub
         End If
 
         ' Board Run
         ret = SAP74X_Run()
-        If (ret <> 0) Then
+        If (ret <> RTOK) Then
             lblStatus.Text() = "AP74X_Run Return Code is " & ret
             Exit Sub
         End If
@@ -96,7 +96,7 @@ Public Class AnalogInputForm
 
         Do
             count += 1
-            SAP74X_GetMem(&H91000008, iSts)
+            SAP74X_GetMem(HNDL_STS, iSts)
             If (count = 5 And iSts <> 11) Then
                 lblStatus.Text() = "ACRO741-01 Initialyze Error!!!"
                 Exit Sub
@@ -124,12 +124,12 @@ Public Class AnalogInputForm
         lblAinData(5) = lblAinData5
 
         ' Board Initialize
-        SAP74X_PutMem(&H91000000, 0, 1)
+        SAP74X_PutMem(HNDL_STRB, STRBOFF, CHKON)
 
-        SAP74X_PutMem(&H9100000C, 2.0!, 1)
+        SAP74X_PutMem(HNDL_REQ, CMD_AI, CHKON)
 
         ' Board Initialize
-        SAP74X_PutMem(&H9100000C, 10.0!, 1)
+        SAP74X_PutMem(HNDL_REQ, CMD_DMY, CHKON)
 
         ' Any status other than 2, 3 or 13 keeps this loop polling. DoEvents keeps the form
         ' responsive while it waits: Ai stays disabled, and CloseDevice ends the poll.
@@ -137,7 +137,7 @@ Public Class AnalogInputForm
         Do
             Application.DoEvents()
             If Not cmdCloseDevice.Enabled Then Exit Sub
-            SAP74X_GetMem(&H91000008, iSts)
+            SAP74X_GetMem(HNDL_STS, iSts)
 
             ' The error statuses call func_StrbAck before returning, just as the success path does
             ' after reading the data.
@@ -160,8 +160,8 @@ Public Class AnalogInputForm
         Loop
 
         ' Each call writes six values starting at element 0, which fits the seven-element arrays.
-        SAP74X_GetArray(&H91000028, 6, sData(0))
-        SAP74X_GetArray(&H91000010, 6, iData(0))
+        SAP74X_GetArray(HNDL_ADDTF, DTLEN, sData(0))
+        SAP74X_GetArray(HNDL_ADDTB, DTLEN, iData(0))
 
         ' Strobe ack set
         If (Not func_StrbAck()) Then
@@ -170,7 +170,7 @@ Public Class AnalogInputForm
         End If
 
         ' Only the six channels with labels are shown.
-        For iCnt = 0 To 5
+        For iCnt = 0 To DTLEN - 1
             szAinData(iCnt) = Hex(iData(iCnt))
             lblAinData(iCnt).Text = "Channel " & iCnt & " = " & szAinData(iCnt).PadLeft(4, "0"c) & "h"
         Next iCnt
@@ -183,7 +183,7 @@ Public Class AnalogInputForm
     ' ----------------------------------------------
     Private Sub cmdCloseDevice_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCloseDevice.Click
         ' Board Exit
-        SAP74X_PutMem(&H9100000C, 99.0!, 1)
+        SAP74X_PutMem(HNDL_REQ, CMD_EXIT, CHKON)
 
         AP74X_CloseDevice()
 

@@ -26,14 +26,14 @@ Public Class AiExtClk
     Private Sub cmdOpenDevice_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOpenDevice.Click
         '--- Open Device ---
         ret = AP74X_OpenDevice()
-        If ret <> 0 Then
+        If ret <> RTOK Then
             lblStatus.Text = "AP74X_OpenDevice Return Code is " & ret
             Exit Sub
         End If
 
         '--- Select Board No. ---
         ret = AP74X_SelBd(iBdNo)
-        If ret <> 0 Then
+        If ret <> RTOK Then
             lblStatus.Text = "AP74X_SelBd Return Code is " & ret
             AP74X_CloseDevice()
             Exit Sub
@@ -41,7 +41,7 @@ Public Class AiExtClk
 
         '--- Reset Board ---
         ret = SAP74X_ResetBd()
-        If ret <> 0 Then
+        If ret <> RTOK Then
             lblStatus.Text = "SAP74X_ResetBd Return Code is " & ret
             AP74X_CloseDevice()
             Exit Sub
@@ -57,14 +57,14 @@ Public Class AiExtClk
     Private Sub cmdLoadRun_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdLoadRun.Click
         '*--- PPC Load ---*
         ret = SAP74X_Load(szPpcPrg)
-        If ret <> 0 Then
+        If ret <> RTOK Then
             lblStatus.Text = "AP74X_Load Return Code is " & ret
             Exit Sub
         End If
 
         '*--- PPC Run ---*
         ret = SAP74X_Run()
-        If ret <> 0 Then
+        If ret <> RTOK Then
             lblStatus.Text = "AP74X_Run Return Code is " & ret
             Exit Sub
         End If
@@ -75,7 +75,7 @@ Public Class AiExtClk
         Dim count As Integer = 0                'Initial value
         Do
             count += 1
-            SAP74X_GetMem(&H91000008, iSts) '20/DEC/2010
+            SAP74X_GetMem(HNDL_STS, iSts) '20/DEC/2010
             If (count = 5 And iSts <> 11) Then
                 lblStatus.Text = "ACRO741-01 Initialyze Error!!!"
                 Exit Sub
@@ -91,7 +91,7 @@ Public Class AiExtClk
         '*--- Allocate Control Variable and Memory Area ---*
         Dim i As Integer
         Dim szData(6) As String        '20/DEC/2010
-        Dim lblAin() As Label = New Label(5) {}   '21/DEC/2010
+        Dim lblAin() As Label = New Label(DTLEN - 1) {}   '21/DEC/2010
         lblAin(0) = lblAinData0
         lblAin(1) = lblAinData1
         lblAin(2) = lblAinData2
@@ -100,11 +100,11 @@ Public Class AiExtClk
         lblAin(5) = lblAinData5
 
         '*--- Mode Set Function Call ---*                          '20/DEC/2010
-        SAP74X_PutMem(&H91000000, 0, 1)     '20/DEC/2010
+        SAP74X_PutMem(HNDL_STRB, STRBOFF, CHKON)     '20/DEC/2010
         '*--- Channel No.Set Function Call ---*
-        SAP74X_PutMem(&H9100000C, 4.0!, 1)    '20/DEC/2010
+        SAP74X_PutMem(HNDL_REQ, CMD_AIEXTCLK, CHKON)    '20/DEC/2010
         '*--- Interval Set Function Call ---*
-        SAP74X_PutMem(&H9100000C, 10.0!, 1)        '20/DEC/2010
+        SAP74X_PutMem(HNDL_REQ, CMD_DMY, CHKON)        '20/DEC/2010
 
         ' Polls the status word until it reads 2, 8 or 18; any other value polls again. DoEvents
         ' keeps the form painting while it waits: AiExtClk stays disabled, and CloseDevice ends
@@ -115,7 +115,7 @@ Public Class AiExtClk
             If Not cmdCloseDevice.Enabled Then Exit Sub
 
             '*--- PPC Read Status Area ---*
-            SAP74X_GetMem(&H91000008, iSts)
+            SAP74X_GetMem(HNDL_STS, iSts)
             Select Case iSts
                 Case 2
                     lblStatus.Text = "Data Normalize ERROR!"
@@ -138,8 +138,8 @@ Public Class AiExtClk
         End While
 
         '*--- 6byte Data Get ---*
-        SAP74X_GetArray(&H91000028, 6, sData(0))         '20/DEC/2010
-        SAP74X_GetArray(&H91000010, 6, iData(0))         '20/DEC/2010
+        SAP74X_GetArray(HNDL_ADDTF, DTLEN, sData(0))         '20/DEC/2010
+        SAP74X_GetArray(HNDL_ADDTB, DTLEN, iData(0))         '20/DEC/2010
 
         '*--- Handshake ---*
         If (func_StrbAck() = False) Then
@@ -148,7 +148,7 @@ Public Class AiExtClk
         End If
 
         '*--- 6byte Display ---*
-        For i = 0 To 5
+        For i = 0 To DTLEN - 1
             ' Hex adds no leading zeros, so PadLeft fills to four digits: &H3A shows as 003Ah.
             ' Longer values are not cut, and a negative value shows eight digits.
             szData(i) = Hex(iData(i))
@@ -159,7 +159,7 @@ Public Class AiExtClk
     Private Sub cmdCloseDevice_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCloseDevice.Click
 
         '*--- Close Request Set Function Call ---*
-        SAP74X_PutMem(&H9100000C, 99.0!, 1)                         '20/DEC/2010
+        SAP74X_PutMem(HNDL_REQ, CMD_EXIT, CHKON)                         '20/DEC/2010
 
         '*--- Device Close ---*
         AP74X_CloseDevice()
